@@ -1,0 +1,7 @@
+Option Explicit On
+
+Imports System.Data.SqlClient
+
+Namespace bc_AdminPublicClass
+
+End Namespace
