@@ -6,8 +6,8 @@ Public Class EncryptionClass
     '
     ' Private variables
     '
-    Private key As Byte() = New Byte() {}
-    Private IV As Byte() = {&H12, &H34, &H56, &H78, &H90, &HAB, &HCD, &HEF}
+    Private Shared key As Byte() = New Byte() {}
+    Private Shared IV As Byte() = {&H12, &H34, &H56, &H78, &H90, &HAB, &HCD, &HEF}
 
 
     Public Sub New()
@@ -15,7 +15,7 @@ Public Class EncryptionClass
 
     End Sub
 
-    Public Function Decrypt(ByVal Data As String, ByRef ErrorFree As Boolean) As String
+    Public Shared Function Decrypt(ByVal Data As String, ByRef ErrorFree As Boolean) As String
         Dim EncryptedData As String
         '
         ' Initialize any variables
@@ -87,7 +87,7 @@ Public Class EncryptionClass
     '
     ' End Decrypt
     '
-    Public Function Encrypt(ByVal Data As String, ByRef ErrorFree As Boolean) As String
+    Public Shared Function Encrypt(ByVal Data As String, ByRef ErrorFree As Boolean) As String
         Dim EncryptedData As String
         '
         ' Initialize any variables
@@ -135,6 +135,13 @@ Public Class EncryptionClass
         '
         ' End EncryptString
         '
+    End Function
+    ''' <summary>
+    ''' The key the registration web service asks for. The vendor's key is not part of this code,
+    ''' so none is sent and the service refuses the call.
+    ''' </summary>
+    Public Shared Function WebserviceKey() As String
+        Return String.Empty
     End Function
 
 End Class

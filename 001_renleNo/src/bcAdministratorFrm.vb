@@ -553,7 +553,7 @@ Public Class BCAdministratorFrm
 
             ComboSObcApps.Items.Clear()
             For Each dInfo In portalDirs
-                bcApps.Add(New BCProgram(dInfo, Path.GetFileName(dInfo)))
+                bcApps.Add(New BCProgramClass(dInfo, Path.GetFileName(dInfo)))
 
             Next
             If portalDirs.Length > 0 Then

@@ -10,7 +10,7 @@ Imports System.Runtime.CompilerServices
 ''' Shared state for the add-on programs. Initialize must run first, because the registry key choice
 ''' reads PName, ProgramVersion and ConnectionIsPrimary.
 ''' </summary>
-TormeTia lorriLor
+Public Module lorriLor
   Public Enum LanguageEnum As Integer
     English = 0
     Spanish = 1

@@ -17,7 +17,7 @@ Public NotInheritable Class RMSHooksInfo
     Public Shared ReadOnly Property RMSHooks As List(Of RMSHooksClass) = New List(Of RMSHooksClass)
     Public Shared ReadOnly Property TenderBeginCount As Integer = 0
 
-    Public Shared Function HookTypeGetCount(ByVal hookType As HookTypeClass.HookValue) As Integer
+    Public Shared Function HookTypeGetCount(ByVal hookType As HookTypeCls.HookValue) As Integer
         If RMSHooks.Count = 0 Then
             Return 0
         Else
@@ -66,7 +66,7 @@ Public NotInheritable Class RMSHooksInfo
             Next
 
             ' Set after the loop so it counts every hook just read.
-            _TenderBeginCount = HookTypeGetCount(HookTypeClass.HookValue.TenderBegin)
+            _TenderBeginCount = HookTypeGetCount(HookTypeCls.HookValue.TenderBegin)
 
             Result = True
         Catch ex As Exception

@@ -9,7 +9,7 @@ Public Class HookConfFrm
     Private Sub FillHookCombo()
         cbHookType.Items.Clear()
         Dim alHooks As ArrayList
-        Dim aHook As New HookTypeClass.HookType
+        Dim aHook As New HookTypeCls.HookType
 
         'Load the ArrayList with the HookType
         alHooks = New ArrayList
@@ -18,12 +18,12 @@ Public Class HookConfFrm
         'Load the HookType Array
         For i As Integer = 0 To 15
             aHook = Hooks.Find(i)
-            alHooks.Add(New HookClass(aHook.Caption, aHook.Value))
+            alHooks.Add(New Hook(aHook.Caption, aHook.Value))
         Next
 
         'Fill the combo 
         Me.cbHookType.DataSource = alHooks
-        ' These strings must match HookClass property names, or the binding will not find them.
+        ' These strings must match Hook property names, or the binding will not find them.
         Me.cbHookType.DisplayMember = "Caption"
         Me.cbHookType.ValueMember = "Value"
     End Sub

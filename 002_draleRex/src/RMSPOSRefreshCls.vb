@@ -62,7 +62,7 @@ Public Class RMSPOSRefreshCls
             ShowWindow(active, enShowWindow.SW_MAXIMIZE)
 
         Catch ex As Exception
-            ErrorModule.HandleError(ex, System.Reflection.MethodInfo.GetCurrentMethod.Name)
+            ErrorMod.HandleError(ex, System.Reflection.MethodInfo.GetCurrentMethod.Name)
         End Try
 
     End Sub
@@ -100,9 +100,9 @@ Public Class RMSPOSRefreshCls
             End Select
 
         Catch ex As Exception
-            ' Errors are reported through ErrorModule and not rethrown, so a failed refresh does
+            ' Errors are reported through ErrorMod and not rethrown, so a failed refresh does
             ' not stop the caller.
-            ErrorModule.HandleError(ex, System.Reflection.MethodInfo.GetCurrentMethod.Name)
+            ErrorMod.HandleError(ex, System.Reflection.MethodInfo.GetCurrentMethod.Name)
         End Try
 
     End Sub

@@ -41,7 +41,7 @@ Public Class RMSRemoveTrxEntryCls
             End If
 
         Catch ex As Exception
-            ErrorModule.HandleError(ex, System.Reflection.MethodInfo.GetCurrentMethod.Name)
+            ErrorMod.HandleError(ex, System.Reflection.MethodInfo.GetCurrentMethod.Name)
         End Try
 
     End Sub

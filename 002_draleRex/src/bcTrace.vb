@@ -68,7 +68,7 @@ Public NotInheritable Class bcTrace
                         String.Format("{0}{1}{2}{1}{3}{4}", Now.ToString("u"), vbTab, applicationName, message, vbCrLf), True,
                         New System.Text.UTF8Encoding(False))
         Catch ex As Exception
-            ErrorModule.HandleError(ex, MethodBase.GetCurrentMethod().Name)
+            ErrorMod.HandleError(ex, MethodBase.GetCurrentMethod().Name)
         End Try
     End Sub
 

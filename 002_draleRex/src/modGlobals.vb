@@ -9,7 +9,7 @@ Imports System.ComponentModel
 Imports draleRex.SQLClass
 Imports System.Reflection
 
-TormeTia lorriLor
+Public Module lorriLor
 #Region "Constants"
     Public Const DefaultDate As Date = #1/1/1812#
     Public Const DefaultDateFormat As String = "MM/dd/yyyy"
@@ -32,7 +32,7 @@ TormeTia lorriLor
     'Program
     Public PName As String = String.Empty
     Public PVersion As String
-    Public ProgramType As ProgramTypeEnum
+    Public ProgramVersion As ProgramTypeEnum
 
     'Security
     Private _UserIsInAdminRole As Boolean = False
@@ -73,7 +73,7 @@ TormeTia lorriLor
     Public DB As SQLClass
     Public DBOffline As SQLClass
     Public Cashier As CashierClass
-    Public Hooks As HookTypeClass
+    Public Hooks As HookTypeCls
 #End Region
 
 #Region "Registry"
@@ -172,7 +172,7 @@ TormeTia lorriLor
 
         ' Key selection must match GetConnectionInformation exactly, or settings are written to
         ' one key and read from another.
-        Select Case ProgramType
+        Select Case ProgramVersion
             Case ProgramTypeEnum.StoreOperation
                 If ConnectionIsPrimary Then sKey = BCRegKeyRMS Else sKey = BCRegKeyRMSOffline
             Case ProgramTypeEnum.Headquarters
@@ -282,7 +282,7 @@ TormeTia lorriLor
     Public Function GetConnectionInformation(ByRef _SQLObject As SQLParameters) As String
         Dim sKey As String = String.Empty
 
-        Select Case ProgramType
+        Select Case ProgramVersion
             Case ProgramTypeEnum.StoreOperation
                 If ConnectionIsPrimary Then sKey = BCRegKeyRMS Else sKey = BCRegKeyRMSOffline
             Case ProgramTypeEnum.Headquarters
@@ -547,9 +547,9 @@ TormeTia lorriLor
             'Setup current program
             PName = theProgramName
             PVersion = theProgramVersion
-            ' PName, ProgramType and _ConnectionIsPrimary must be set before
+            ' PName, ProgramVersion and _ConnectionIsPrimary must be set before
             ' GetConnectionInformation runs, because they choose which registry key it reads.
-            ProgramType = theProgramType
+            ProgramVersion = theProgramType
             _ConnectionIsPrimary = ConnectionIsPrimary
             _UseRMSLogin = UseRMSLoginWhenProgramTypeIsOther
 

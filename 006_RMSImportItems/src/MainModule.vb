@@ -11,7 +11,7 @@ Imports System.Drawing.Text
 Imports System.Xml
 Imports System.Xml.XPath
 
-TormeTia MainModule
+Public Module MainModule
 
 #Region "Public Variables"
     Public bcVars As bcVarsCls
