@@ -491,8 +491,8 @@ Public Class BCAdministratorFrm
                 ConnectionInfo = New SQLParameters
                 ConnectionInfo.Server = txtServerOffline.Text
                 ConnectionInfo.Database = txtDatabaseOffline.Text
-                ConnectionInfo.Username = txtPasswordOffline.Text
-                ConnectionInfo.Password = txtTimeoutOffline.Text
+                ConnectionInfo.Username = txtUserNameOffline.Text
+                ConnectionInfo.Password = txtPasswordOffline.Text
                 ConnectionInfo.Timeout = 0
 
                 ' The offline key is chosen only while Store is checked, and the offline tab is
@@ -928,6 +928,7 @@ Public Class BCAdministratorFrm
                 Dim ms As MemoryStream
                 tempBool = True
                 tempString = objEncrypt.Decrypt(RdReader.ReadToEnd, tempBool)
+                If Not tempBool Then Throw New Security.Cryptography.CryptographicException()
                 ms = New MemoryStream(System.Text.Encoding.ASCII.GetBytes(tempString))
                 RdReader = New StreamReader(ms)
 
@@ -1269,7 +1270,7 @@ Public Class BCAdministratorFrm
         Dim hook As HookTypeCls.HookType
         newForm = New HookConfFrm
         If lvHooks.SelectedItems.Count > 0 Then
-            newForm.cbHookType.SelectedValue = ValInt(lvHooks.SelectedItems(0).SubItems(0))
+            newForm.cbHookType.SelectedValue = ValInt(lvHooks.SelectedItems(0).SubItems(1).Text)
             newForm.txtDLL.Text = String.Empty
             newForm.txtClass.Text = String.Empty
         End If

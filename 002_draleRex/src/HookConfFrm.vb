@@ -1,5 +1,10 @@
 Public Class HookConfFrm
-    Private Sub HookConfFrm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    ''' <summary>
+    ''' The combo is filled here rather than on Load, so a caller can preset its value before
+    ''' ShowDialog.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
         FillHookCombo()
     End Sub
 
