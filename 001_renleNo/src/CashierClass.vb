@@ -69,10 +69,10 @@ End Class
 ''' </summary>
 Public Class CashierLoginFrm
     Inherits Form
-    Friend txtUsername As New TextBox With {.Location = New Point(100, 12), .Width = 160}
-    Friend txtPassword As New TextBox With {.Location = New Point(100, 40), .Width = 160, .PasswordChar = "*"c}
-    Friend btnOK As New Button With {.Text = "OK", .Location = New Point(104, 72), .DialogResult = DialogResult.OK}
-    Friend btnCancel As New Button With {.Text = "Cancel", .Location = New Point(185, 72), .DialogResult = DialogResult.Cancel}
+    Friend txtUsername As New TextBox With {.Name = "txtUsername", .Location = New Point(100, 12), .Width = 160}
+    Friend txtPassword As New TextBox With {.Name = "txtPassword", .Location = New Point(100, 40), .Width = 160, .PasswordChar = "*"c}
+    Friend btnOK As New Button With {.Name = "btnOK", .Text = "OK", .Location = New Point(104, 72), .DialogResult = DialogResult.OK}
+    Friend btnCancel As New Button With {.Name = "btnCancel", .Text = "Cancel", .Location = New Point(185, 72), .DialogResult = DialogResult.Cancel}
 
     Public Sub New()
         Text = My.Resources.Strings.Msg_Login_TitleVerifyPassword

@@ -45,7 +45,7 @@ Namespace My
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("http://registration.example/online/registrationservice.asmx")>  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://localhost:9/online/registrationservice.asmx")>  _
         Public ReadOnly Property renleNo_MibeVel_registrationservice() As String
             Get
                 Return CType(Me("renleNo_MibeVel_registrationservice"),String)
