@@ -559,6 +559,8 @@ Public Module lorriLor
     StoreOperation = 0
     Headquarters = 1
     Other = 2
+    ' A program of its own, with its settings under its name, as Other.
+    ProductionVersion = Other
   End Enum
   ''' <summary>
   ''' A structure, so GetConnectionInformation needs ByRef to hand values back. Assigning Nothing

@@ -25,6 +25,8 @@ Public Module lorriLor
         StoreOperation
         Headquarters
         Other
+        ' A program of its own, with its settings under its name, as Other.
+        Menu = Other
     End Enum
 #End Region
 

@@ -79,7 +79,7 @@ Public Class MainFrm
                 ' from being set.
                 orderDictionary.Add(CInt(row("ColumnOrder")), so)
             Next
-            For counter As Integer = 0 To orderDictionary.Count
+            For counter As Integer = 0 To orderDictionary.Count - 1
                 Select Case orderDictionary.Keys(counter)
                     Case 1
                         GridDistribution.RootTable.Columns(4).Caption = "Store " & orderDictionary.Values(counter).StoreID.ToString

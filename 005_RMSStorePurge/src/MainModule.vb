@@ -133,4 +133,57 @@ Module MainModule
         Return li
     End Function
 #End Region
+#Region " start "
+    ''' <summary>
+    ''' Asks the database type, connects (the BC Administrator prompts until a connection works or
+    ''' the user cancels), asks what to purge and runs the lists in order.
+    ''' </summary>
+    <STAThread()> _
+    Public Sub Main()
+        Application.EnableVisualStyles()
+        Dim IsHeadquarters As Boolean
+        Using TypeFrm As New StoreHQFrm
+            If TypeFrm.ShowDialog() <> DialogResult.OK Then Exit Sub
+            IsHeadquarters = TypeFrm.IsDBHeadquarters
+        End Using
+        Dim Msg As String = renleNo.lorriLor.Initialize(My.Application.Info.Title, If(IsHeadquarters, renleNo.lorriLor.ProgramVersionEnum.Headquarters, renleNo.lorriLor.ProgramVersionEnum.StoreOperation))
+        If renleNo.lorriLor.DB Is Nothing OrElse renleNo.lorriLor.DB.SQLConnection Is Nothing Then
+            If Msg <> String.Empty Then MessageBox.Show(Msg, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
+        Using Frm As New PurgeFrm(IsHeadquarters)
+            If Frm.ShowDialog() <> DialogResult.OK Then Exit Sub
+            Dim Commands As List(Of String) = If(IsHeadquarters, getDeleteCommandsHistoryHQ(), getDeleteCommandsHistoryStore())
+            If Frm.chkItems.Checked Then Commands.AddRange(getDeleteCommandsItems())
+            Try
+                Dim Rows As Integer = Purge(Commands, Frm.PurgeDate, Frm.StoreID)
+                MessageBox.Show(String.Format("Purge finished: {0} rows deleted.", Rows), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Catch ex As Exception
+                MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Runs the statements in order on one connection with @date and @StoreID; the first failure
+    ''' stops the rest. Returns the rows deleted.
+    ''' </summary>
+    Public Function Purge(ByVal Commands As List(Of String), ByVal PurgeDate As Date, ByVal StoreID As Integer) As Integer
+        Dim Rows As Integer = 0
+        Using cmd As New SqlClient.SqlCommand With {.Connection = renleNo.lorriLor.DB.SQLConnection, .CommandTimeout = 0}
+            cmd.Parameters.AddWithValue("@date", PurgeDate)
+            cmd.Parameters.AddWithValue("@StoreID", StoreID)
+            renleNo.lorriLor.DB.Open()
+            Try
+                For Each Sql As String In Commands
+                    cmd.CommandText = Sql
+                    Rows += cmd.ExecuteNonQuery()
+                Next
+            Finally
+                renleNo.lorriLor.DB.Close()
+            End Try
+        End Using
+        Return Rows
+    End Function
+#End Region
 End Module
