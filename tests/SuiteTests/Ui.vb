@@ -49,6 +49,27 @@ Public Class UiScript
                                                  End Function)
     End Function
 
+    ''' <summary>Waits for a file dialog and chooses path in it, as a user types it and clicks.</summary>
+    Public Function ChooseFile(ByVal path As String) As UiScript
+        Return Do_("file dialog for " & path, Function(f)
+                                                  Dim name As ComboBox = FindAll(Of ComboBox)(f).LastOrDefault()
+                                                  Dim ok As Button = FindAll(Of Button)(f).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save")
+                                                  If name Is Nothing OrElse ok Is Nothing OrElse Not f.GetType().FullName.Contains("FileDialog") Then Return False
+                                                  name.Text = path
+                                                  f.BeginInvoke(New MethodInvoker(AddressOf ok.PerformClick))
+                                                  Return True
+                                              End Function)
+    End Function
+
+    Private Shared Function FindAll(Of T As Control)(ByVal parent As Control) As List(Of T)
+        Dim found As New List(Of T)
+        For Each c As Control In parent.Controls
+            If TypeOf c Is T Then found.Add(CType(c, T))
+            found.AddRange(FindAll(Of T)(c))
+        Next
+        Return found
+    End Function
+
     ''' <summary>Runs the blocking code with the steps driving its forms; throws on a failed step.</summary>
     Public Sub Run(ByVal blocking As Action)
         Tmr.Start()
