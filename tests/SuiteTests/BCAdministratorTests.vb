@@ -15,9 +15,12 @@ Module BCAdministratorTests
         GC.Collect()
         GC.WaitForPendingFinalizers()
         Dim main As MethodInfo = GetType(bcAdministrator4.TestFrm).Assembly.GetType("bcAdministrator4.bcAdministratorMain").GetMethod("Main")
-        script.Run(Sub() main.Invoke(Nothing, Nothing))
-        ' Sub Main ends with Application.Exit, whose quit message is drained as a process exit would.
-        Application.DoEvents()
+        Try
+            script.Run(Sub() main.Invoke(Nothing, Nothing))
+        Finally
+            ' Sub Main ends with Application.Exit, whose quit message is drained as a process exit would.
+            Application.DoEvents()
+        End Try
     End Sub
 
     Private Function Ctl(Of T As Control)(ByVal f As Form, ByVal name As String) As T
@@ -192,5 +195,135 @@ Module BCAdministratorTests
         AreEqual(0, CInt(TestDb.Exec("STORE1", "SELECT COUNT(*) FROM bcScriptTwo")), "second script")
         AreEqual("Script executed successfully.", singleStatus, "single script")
         AreEqual(0, CInt(TestDb.Exec("STORE1", "SELECT COUNT(*) FROM bcScriptThree")), "single script ran")
+    End Sub
+    Private Sub ClickLink(ByVal f As Form, ByVal name As String)
+        Dim link As LinkLabel = Ctl(Of LinkLabel)(f, name)
+        GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(link, New Object() {New LinkLabelLinkClickedEventArgs(link.Links(0))})
+    End Sub
+
+    ''' <summary>The 30 hook slots as the point-of-sale program keeps them, the given hooks first.</summary>
+    Private Sub MakeHookSlots(ByVal ParamArray hooks() As String)
+        For i As Integer = 0 To 29
+            Using k As RegistryKey = Registry.LocalMachine.CreateSubKey(draleRex.RMSHookRegKey & i.ToString("000"))
+                k.SetValue("ObjectName", If(i < hooks.Length, hooks(i).Split(","c)(0), ""))
+                k.SetValue("HookType", If(i < hooks.Length, hooks(i).Split(","c)(1), "0"))
+            End Using
+        Next
+    End Sub
+
+    Private Function HookRows(ByVal f As Form) As String
+        Return String.Join("|", From item As ListViewItem In Ctl(Of ListView)(f, "lvHooks").Items Select item.Text & "," & item.SubItems(1).Text)
+    End Function
+
+    Private Sub AddHook(ByVal script As UiScript, ByVal dll As String, ByVal cls As String, ByVal hookType As Integer)
+        script.OnForm(Of draleRex.HookConfFrm)(Sub(h)
+                                                  UiScript.Ctl(Of ComboBox)(h, "cbHookType").SelectedValue = hookType
+                                                  UiScript.Ctl(Of TextBox)(h, "txtDLL").Text = dll
+                                                  UiScript.Ctl(Of TextBox)(h, "txtClass").Text = cls
+                                                  UiScript.Ctl(Of Button)(h, "btnOK").PerformClick()
+                                              End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The hook list loads the 30 registry slots; Add checks each field and adds "dll.class" with
+    ''' the type chosen (preset from the selected row); Up moves a row; Save writes Count and the
+    ''' slots; Remove takes a row out; Load rereads the registry.
+    ''' </summary>
+    Public Sub TestHooksAddMoveSave()
+        ForgetStoreConnections()
+        MakeHookSlots("pos.start,7")
+        Dim loaded As String = Nothing, added As String = Nothing, moved As String = Nothing, removed As String = Nothing, reloaded As String = Nothing
+        Dim preset As Object = Nothing
+        Dim script As New UiScript
+        script.OnForm(Of draleRex.BCAdministratorFrm)(Sub(f)
+                                                          Ctl(Of TabControl)(f, "TabControl1").SelectedIndex = 3
+                                                          loaded = HookRows(f)
+                                                          ClickLink(f, "llAdd")
+                                                      End Sub) _
+            .OnForm(Of draleRex.HookConfFrm)(Sub(h) UiScript.Ctl(Of Button)(h, "btnOK").PerformClick()) _
+            .Answer("DLL", DialogResult.OK)
+        AddHook(script, "MyHooks ", "Receipt", 1)
+        script.OnForm(Of draleRex.BCAdministratorFrm)(Sub(f)
+                                                          Ctl(Of ListView)(f, "lvHooks").Items(0).Selected = True
+                                                          ClickLink(f, "llAdd")
+                                                      End Sub) _
+            .OnForm(Of draleRex.HookConfFrm)(Sub(h)
+                                                  preset = UiScript.Ctl(Of ComboBox)(h, "cbHookType").SelectedValue
+                                                  UiScript.Ctl(Of Button)(h, "btnCancel").PerformClick()
+                                              End Sub) _
+            .OnForm(Of draleRex.BCAdministratorFrm)(Sub(f) ClickLink(f, "llAdd"))
+        AddHook(script, "Tender", "Begin", 2)
+        script.OnForm(Of draleRex.BCAdministratorFrm)(Sub(f)
+                                                          added = HookRows(f)
+                                                          Dim lv As ListView = Ctl(Of ListView)(f, "lvHooks")
+                                                          lv.SelectedItems.Clear()
+                                                          lv.Items(2).Selected = True
+                                                          Ctl(Of Button)(f, "btnUp").PerformClick()
+                                                          moved = HookRows(f)
+                                                          Ctl(Of Button)(f, "btnSaveReg").PerformClick()
+                                                      End Sub) _
+            .Answer("Save the hook configuration", DialogResult.Yes) _
+            .OnForm(Of draleRex.BCAdministratorFrm)(Sub(f)
+                                                          Dim lv As ListView = Ctl(Of ListView)(f, "lvHooks")
+                                                          lv.SelectedItems.Clear()
+                                                          lv.Items(0).Selected = True
+                                                          ClickLink(f, "llRemove")
+                                                          removed = HookRows(f)
+                                                          Ctl(Of Button)(f, "btnLoadReg").PerformClick()
+                                                          reloaded = HookRows(f)
+                                                          f.Close()
+                                                      End Sub) _
+            .Answer("not valid", DialogResult.Yes)
+        RunAdministrator(script)
+        AreEqual("pos.start,7", loaded, "loaded")
+        AreEqual(7, preset, "type preset from the selected row")
+        AreEqual("pos.start,7|myhooks.receipt,1|tender.begin,2", added, "added")
+        AreEqual("pos.start,7|tender.begin,2|myhooks.receipt,1", moved, "moved up")
+        AreEqual("tender.begin,2|myhooks.receipt,1", removed, "removed")
+        AreEqual(moved, reloaded, "reloaded from the registry")
+        AreEqual("3", TestDb.ReadValue(draleRex.RMSHookRegKey, "Count"), "Count")
+        AreEqual("tender.begin", TestDb.ReadValue(draleRex.RMSHookRegKey & "001", "ObjectName"), "slot 1")
+        AreEqual("0", TestDb.ReadValue(draleRex.RMSHookRegKey & "029", "Parameter"), "unused slot")
+    End Sub
+
+    ''' <summary>
+    ''' Export writes the list to an XML file; Import reads it back into an empty list, and with
+    ''' rows present No appends.
+    ''' </summary>
+    Public Sub TestHooksExportImport()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "RMSHooksConfiguration.XML")
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        ForgetStoreConnections()
+        MakeHookSlots("tender.begin,2", "myhooks.receipt,1")
+        Dim imported As String = Nothing, appended As String = Nothing
+        Dim script As New UiScript
+        script.OnForm(Of draleRex.BCAdministratorFrm)(Sub(f)
+                                                          Ctl(Of TabControl)(f, "TabControl1").SelectedIndex = 3
+                                                          Ctl(Of Button)(f, "btnExportReg").PerformClick()
+                                                      End Sub) _
+            .ChooseFile(file) _
+            .Answer("exported", DialogResult.OK) _
+            .OnForm(Of draleRex.BCAdministratorFrm)(Sub(f)
+                                                          ClickLink(f, "llClear")
+                                                          Ctl(Of Button)(f, "btnImportReg").PerformClick()
+                                                      End Sub) _
+            .ChooseFile(file) _
+            .Answer("imported", DialogResult.OK) _
+            .OnForm(Of draleRex.BCAdministratorFrm)(Sub(f)
+                                                          imported = HookRows(f)
+                                                          Ctl(Of Button)(f, "btnImportReg").PerformClick()
+                                                      End Sub) _
+            .Answer("Replace the current hooks", DialogResult.No) _
+            .ChooseFile(file) _
+            .Answer("imported", DialogResult.OK) _
+            .OnForm(Of draleRex.BCAdministratorFrm)(Sub(f)
+                                                          appended = HookRows(f)
+                                                          f.Close()
+                                                      End Sub) _
+            .Answer("not valid", DialogResult.Yes)
+        RunAdministrator(script)
+        Check(IO.File.ReadAllText(file).Contains("<ObjectName>myhooks.receipt</ObjectName>"), "exported file")
+        AreEqual("tender.begin,2|myhooks.receipt,1", imported, "imported")
+        AreEqual(imported & "|" & imported, appended, "appended")
     End Sub
 End Module

@@ -52,9 +52,9 @@ Public Class UiScript
     ''' <summary>Waits for a file dialog and chooses path in it, as a user types it and clicks.</summary>
     Public Function ChooseFile(ByVal path As String) As UiScript
         Return Do_("file dialog for " & path, Function(f)
-                                                  Dim name As ComboBox = FindAll(Of ComboBox)(f).LastOrDefault()
+                                                  Dim name As ComboBox = FindAll(Of ComboBox)(f).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
                                                   Dim ok As Button = FindAll(Of Button)(f).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save")
-                                                  If name Is Nothing OrElse ok Is Nothing OrElse Not f.GetType().FullName.Contains("FileDialog") Then Return False
+                                                  If name Is Nothing OrElse ok Is Nothing OrElse Not f.GetType().FullName.Contains("DialogForm") Then Return False
                                                   name.Text = path
                                                   f.BeginInvoke(New MethodInvoker(AddressOf ok.PerformClick))
                                                   Return True
@@ -115,7 +115,7 @@ Public Class UiScript
         ElseIf top.Modal Then
             top.DialogResult = DialogResult.Cancel
         Else
-            top.Close()
+            top.BeginInvoke(New MethodInvoker(AddressOf top.Close))
         End If
     End Sub
 
