@@ -5,7 +5,9 @@ set -eu
 cd "$(dirname "$0")/.."
 dotnet build Suite.slnx -c Release -nologo -v q
 work=$(mktemp -d)
-export SUITE_SQL_PORT=${SUITE_SQL_PORT:-14330} SUITE_SQL_USER=sa SUITE_SQL_PASSWORD=Secret1
+port=$((14330 + RANDOM % 1000))
+while (echo > /dev/tcp/127.0.0.1/$port) 2>/dev/null; do port=$((port + 1)); done
+export SUITE_SQL_PORT=$port SUITE_SQL_USER=sa SUITE_SQL_PASSWORD=Secret1
 dotnet stubs/SqlServer/bin/Release/net10.0/SqlServer.dll --port $SUITE_SQL_PORT --data "$work/sql" \
   --user $SUITE_SQL_USER --password $SUITE_SQL_PASSWORD --hq HQDB > "$work/sqlserver.log" 2>&1 &
 sql=$!
