@@ -137,4 +137,75 @@ Module RegistrationTests
             .Run(Sub() frm.ShowDialog())
         AreEqual("new store", frm.Comment, "comment")
     End Sub
+    ''' <summary>Connects draleRex to a store database that holds the store's details.</summary>
+    Private Sub ConnectStore(ByVal database As String, ByVal phone As String)
+        TestDb.SaveConnection(draleRex.BCRegKeyRMS, database)
+        TestDb.Exec(database, "DELETE FROM Configuration; INSERT INTO Configuration (StoreID, StoreName, StorePhone, StoreEmail) VALUES (12, 'Corner Store', @Phone, 'shop@example.com')", "@Phone", phone)
+        AreEqual("", draleRex.InitializeBC(), "initialize")
+    End Sub
+
+    ''' <summary>
+    ''' Internet registration shows the store from the database, refuses a malformed key, sends the
+    ''' store details with a comment to the registration service, which refuses here, and takes a
+    ''' well-formed key.
+    ''' </summary>
+    Public Sub TestInternetRegistrationScreenSendsAndChecksKey()
+        ConnectStore("REGSTORE", "555-0100")
+        Dim key As String = draleRex.SerialNumberClass.GenerateRandom()
+        Dim storeName As String = Nothing
+        Dim frm As New draleRex.RegistrationInternetFrm(New draleRex.LicenseClass(5), False)
+        Dim script As New UiScript
+        script.OnForm(Of draleRex.RegistrationInternetFrm)(Sub(f)
+                                                              storeName = UiScript.Ctl(Of TextBox)(f, "txtStoreName").Text
+                                                              UiScript.Ctl(Of MaskedTextBox)(f, "txtSerialNumber").Text = "ABCDABCDABCDABCD"
+                                                              Click(f, "btnOK")
+                                                          End Sub) _
+            .Answer("not valid. (2)", DialogResult.OK) _
+            .OnForm(Of draleRex.RegistrationInternetFrm)(Sub(f) Click(f, "btnSend")) _
+            .OnForm(Of draleRex.CustomerDetailQueueFrm)(Sub(f)
+                                                            UiScript.Ctl(Of TextBox)(f, "txtComment").Text = "new store"
+                                                            Click(f, "btnOK")
+                                                        End Sub) _
+            .Answer("Send store information", DialogResult.Yes) _
+            .Answer("Method: btnSend_Click", DialogResult.OK) _
+            .OnForm(Of draleRex.RegistrationInternetFrm)(Sub(f)
+                                                              UiScript.Ctl(Of MaskedTextBox)(f, "txtSerialNumber").Text = key
+                                                              Click(f, "btnOK")
+                                                          End Sub) _
+            .Run(Sub() frm.ShowDialog())
+        AreEqual("Corner Store", storeName, "store name")
+        AreEqual(key, frm.ApplicationKey, "key")
+    End Sub
+
+    ''' <summary>A store without a phone number cannot register: the screen says so and disables OK.</summary>
+    Public Sub TestInternetRegistrationNeedsStorePhone()
+        ConnectStore("REGSTORE2", "")
+        Dim okEnabled As Boolean = True
+        Dim script As New UiScript
+        Dim frm As draleRex.RegistrationInternetFrm = Nothing
+        script.Answer("phone number is missing", DialogResult.OK) _
+            .Run(Sub() frm = New draleRex.RegistrationInternetFrm(New draleRex.LicenseClass(5), False))
+        script = New UiScript
+        script.OnForm(Of draleRex.RegistrationInternetFrm)(Sub(f)
+                                                              okEnabled = UiScript.Ctl(Of Button)(f, "btnOK").Enabled
+                                                              Click(f, "btnCancel")
+                                                          End Sub).Run(Sub() frm.ShowDialog())
+        Check(Not okEnabled, "OK disabled")
+    End Sub
+
+    ''' <summary>The store confirmation shows the current store beside the one on record, and asks.</summary>
+    Public Sub TestStoreConfirmationScreen()
+        ConnectStore("REGSTORE", "555-0100")
+        Dim frm As New draleRex.RegistrationStoreInfoFrm With {.StoreInfoCurrent = New draleRex.StoreInfoClass, .StoreInfoOriginal = "9~Old Name~555-0199~M-77"}
+        Dim shown As String = Nothing
+        Dim script As New UiScript
+        script.OnForm(Of draleRex.RegistrationStoreInfoFrm)(Sub(f)
+                                                               shown = String.Join("|", From n In {"txtStoreID", "txtStoreName", "txtBcStoreID", "txtBcStoreName", "txtBcMerchantNumber"} Select UiScript.Ctl(Of TextBox)(f, n).Text)
+                                                               Click(f, "btnOK")
+                                                           End Sub) _
+            .Answer("Are you sure", DialogResult.Yes) _
+            .Run(Sub() frm.ShowDialog())
+        AreEqual("12|Corner Store|9|Old Name|M-77", shown, "shown")
+        AreEqual(DialogResult.OK, frm.DialogResult, "confirmed")
+    End Sub
 End Module
