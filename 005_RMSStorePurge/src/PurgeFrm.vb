@@ -8,7 +8,7 @@ Public Class PurgeFrm
     Inherits Form
     Friend dtpDate As New DateTimePicker With {.Name = "dtpDate", .Format = DateTimePickerFormat.Short, .Location = New Point(110, 12), .Width = 150}
     Friend cbStore As New ComboBox With {.Name = "cbStore", .DropDownStyle = ComboBoxStyle.DropDownList, .Location = New Point(110, 40), .Width = 150}
-    Friend chkItems As New CheckBox With {.Name = "chkItems", .Text = "Also purge items created before the date that never moved", .Location = New Point(12, 70), .Size = New Size(300, 20)}
+    Friend chkItems As New CheckBox With {.Name = "chkItems", .Text = "Also purge old items that never moved", .Location = New Point(12, 70), .AutoSize = True}
     Friend btnOK As New Button With {.Name = "btnOK", .Text = "Purge", .Location = New Point(154, 100), .DialogResult = DialogResult.OK}
     Friend btnCancel As New Button With {.Name = "btnCancel", .Text = "Cancel", .Location = New Point(235, 100), .DialogResult = DialogResult.Cancel}
 
