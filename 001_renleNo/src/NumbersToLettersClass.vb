@@ -130,6 +130,7 @@ Public Class NumbersToLettersClass
                         Else
                             Letra = Letra & " "
                         End If
+                        If Numero - Int(Numero / 100000000.0) * 100000000.0 < 1000000.0 Then Letra = Letra & "millones "
 
                     End If
 
@@ -163,7 +164,7 @@ Public Class NumbersToLettersClass
                 If Numero < 10000000.0 And Numero >= 1000000.0 Then
 
                     If Int(Numero / 1000000.0) = 1.0 Then
-                        Letra = Letra & " un millón "
+                        Letra = Letra & If(Letra = "", " un millón ", "un millones ")
                     Else
                         Letra = Letra & Unidades(Int(Numero / 1000000.0))
                         Letra = Letra & " millones "
@@ -186,6 +187,7 @@ Public Class NumbersToLettersClass
                         Else
                             Letra = Letra & " "
                         End If
+                        If Numero - Int(Numero / 100000.0) * 100000.0 < 1000.0 Then Letra = Letra & "mil "
 
                     End If
 
@@ -301,7 +303,7 @@ Public Class NumbersToLettersClass
 
     End Function
 
-    Public Function GetEnglishWords(ByVal N As Long) As String
+    Public Function GetEnglishWords(ByVal N As Double) As String
 
         Dim DollarFraction As Double
         Dim TheNumber As String
@@ -319,8 +321,6 @@ Public Class NumbersToLettersClass
         DollarFraction = Math.Abs(N - Fix(N))
 
         If N < 0 Or DollarFraction <> 0 Then
-            ' Math.Abs on Long.MinValue throws OverflowException, so that value cannot be
-            ' converted.
             N = Math.Abs(Fix(N))
         End If
 

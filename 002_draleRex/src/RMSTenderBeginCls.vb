@@ -27,10 +27,10 @@ Public Class RMSTenderBeginCls
                     TenderCount = 0
 
                 Case enumTenderBeginVariableAction.TenderBeginHook
-                    ' Records how many tenders the sale had when tender begin ran.
-                    TenderCount = Session.Transaction.Tenders.Count
                     TenderBeginStarted = True
                     If Session IsNot Nothing Then
+                        ' Records how many tenders the sale had when tender begin ran.
+                        TenderCount = Session.Transaction.Tenders.Count
                         RMS.SetVariableCommandForHTML(Session, RMSHtmlCmdCls.enumHtmlActionVariable.ClearVariable)
                     End If
 
