@@ -2,9 +2,21 @@ Imports System.IO
 Imports System.Xml.Serialization
 
 ''' <summary>
-''' The messages exchanged with the registration web service.
+''' The licence check of a program, and the messages exchanged with the registration web service.
 ''' </summary>
 Public Class RegistrationClass
+    Private ReadOnly _ApplicationGuid As String
+
+    ''' <summary>ApplicationGuid is the program's encrypted application GUID.</summary>
+    Public Sub New(ByVal ApplicationGuid As String)
+        _ApplicationGuid = ApplicationGuid
+    End Sub
+
+    ''' <summary>The licence check of SecurityClass, which answers True when the program is blocked.</summary>
+    Public Function IsLicenseValid() As Boolean
+        Return Not New SecurityClass(_ApplicationGuid).CheckRegistration()
+    End Function
+
     ''' <summary>The store details and comment sent to the customer detail queue.</summary>
     <XmlType(TypeName:="CustomerDetailQueue")>
     Public Class CustomerDetailQueueClass

@@ -35,6 +35,13 @@ Public Module lorriLor
     Public PName As String = String.Empty
     Public PVersion As String
     Public ProgramVersion As ProgramTypeEnum
+    ' The licence check and the manual registration screen (linked from 001) read these.
+    Public Encryption As EncryptionClass
+    Public Enum LanguageEnum As Integer
+        English = 0
+        Spanish = 1
+    End Enum
+    Public Language As LanguageEnum = LanguageEnum.English
 
     'Security
     Private _UserIsInAdminRole As Boolean = False

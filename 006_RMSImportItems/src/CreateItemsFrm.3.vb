@@ -616,6 +616,11 @@ Partial Public Class CreateItemsFrm
             .Add("SaleStartDate")
             .Add("SaleEndDate")
             .Add("LastUpdated")
+            .Add("ID")
+            .Add("Computer")
+            .Add("ItemStatus")
+            .Add("LogText")
+            .Add("LogTime")
         End With
 
 

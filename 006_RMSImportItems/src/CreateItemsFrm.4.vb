@@ -246,7 +246,7 @@ Partial Public Class CreateItemsFrm
             If GridItems.RootTable.Columns.Contains("PriceLowerBound") Then UpdatePriceLowerBound = GridItems.RootTable.Columns("PriceLowerBound").Visible
             If GridItems.RootTable.Columns.Contains("PriceUpperBound") Then UpdatePriceUpperBound = GridItems.RootTable.Columns("PriceUpperBound").Visible
             If GridItems.RootTable.Columns.Contains("SalePrice") Then UpdateSalePrice = GridItems.RootTable.Columns("SalePrice").Visible
-            If GridItems.RootTable.Columns.Contains("SaleStardDate") Then UpdateSalePriceStartDate = GridItems.RootTable.Columns("SaleStardDate").Visible
+            If GridItems.RootTable.Columns.Contains("SaleStartDate") Then UpdateSalePriceStartDate = GridItems.RootTable.Columns("SaleStartDate").Visible
             If GridItems.RootTable.Columns.Contains("SaleEndDate") Then UpdateSalePriceEndDate = GridItems.RootTable.Columns("SaleEndDate").Visible
 
             Cursor = Cursors.Default
@@ -268,18 +268,18 @@ Partial Public Class CreateItemsFrm
         Try
             If e.Row.RowType = Janus.Windows.GridEX.RowType.Record Then
 
-                If CInt(e.Row.Cells("ItemStatus").Value) = Enums.ItemStatus.Error Then
+                If CInt(e.Row.Cells("ItemStatus").Value) = enumItemStatus.isError Then
                     e.Row.Cells("LogText").ToolTipText = DirectCast(e.Row.Cells("LogText").Value, String)
                 End If
 
             ElseIf e.Row.RowType = Janus.Windows.GridEX.RowType.GroupHeader Then
                 '// Group name caption
                 Select Case CByte(e.Row.GroupValue)
-                    Case Enums.ItemStatus.Add
+                    Case enumItemStatus.isAdd
                         e.Row.GroupCaption = String.Format("{0} ({1})", Strings.Caption_Group_Add, e.Row.GetSubTotal(e.Row.Group.Column, Janus.Windows.GridEX.AggregateFunction.Count).ToString)
-                    Case Enums.ItemStatus.Edit
+                    Case enumItemStatus.isEdit
                         e.Row.GroupCaption = String.Format("{0} ({1})", Strings.Caption_Group_Edit, e.Row.GetSubTotal(e.Row.Group.Column, Janus.Windows.GridEX.AggregateFunction.Count).ToString)
-                    Case Enums.ItemStatus.Error
+                    Case enumItemStatus.isError
                         e.Row.GroupCaption = String.Format("{0} ({1})", Strings.Caption_Group_Error, e.Row.GetSubTotal(e.Row.Group.Column, Janus.Windows.GridEX.AggregateFunction.Count).ToString)
                 End Select
             End If
@@ -483,7 +483,7 @@ Partial Public Class CreateItemsFrm
         Catch ex As Exception
             HandleError(ex, System.Reflection.MethodBase.GetCurrentMethod.Name)
         Finally
-            Cursor = Cursors.WaitCursor
+            Cursor = Cursors.Default
         End Try
         ValidateItems()
         HasErrors()

@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports Janus.Windows.GridEX
 Imports draleRex.lorriLor
 Imports draleRex.evvaRoModule
-Imports draleRex.ErrorMod
+Imports RMSImportItems.ErrorMod
 Imports System.Reflection.MethodBase
 
 Partial Public Class CreateItemsFrm

@@ -527,7 +527,7 @@ Public Class ImportFrm
                 Exit Sub
             End If
 
-            If Not xDataSet.Tables.Contains("General") And Not xDataSet.Tables.Contains("MappedFields") Then
+            If Not xDataSet.Tables.Contains("General") And Not xDataSet.Tables.Contains("MappingField") Then
                 MessageBox.Show("Invalid file (Format) !", PName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If

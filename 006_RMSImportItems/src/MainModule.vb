@@ -54,7 +54,7 @@ Public Module MainModule
             VerticalBarCaption = My.Resources.Strings.Delimiter_VerticalBar
         End Sub
     End Structure
-    Public MyDelimiter As Delimiters
+    Public MyDelimiter As New Delimiters(String.Empty)
 
     ''' <summary>
     ''' Byte-backed with implicit values isAdd = 0, isEdit = 1, isError = 2.

@@ -284,7 +284,7 @@ Public Class NewItemFrm
             ' Column defaults go in first so that the explicit assignments below override any
             ' column they share. Moving this loop after them would overwrite the entered values.
             For Each C As ColumnTypeClass.bcColumnType In MyColumns.Columns
-                TheRow(C.Name) = MyColumns(C.Key)
+                TheRow(C.Name) = MyColumns(C.Key, Nothing)
             Next
 
             TheRow.Item("ItemStatus") = 0

@@ -330,6 +330,28 @@ Public Class ShowFieldsFrm
 
 #Region " Drag and Drop Code "
 
+    Private Sub lbVisible_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        SetDragBox(lbVisible, e)
+    End Sub
+
+    Private Sub lbAvail_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+        SetDragBox(lbAvail, e)
+    End Sub
+
+    ''' <summary>
+    ''' Records the item under the mouse and a box of the system drag size around the point. The
+    ''' MouseMove handlers start the drag once the mouse leaves the box; off any item there is no box.
+    ''' </summary>
+    Private Sub SetDragBox(ByVal lb As ListBox, ByVal e As System.Windows.Forms.MouseEventArgs)
+        indexOfItemUnderMouseToDrag = lb.IndexFromPoint(e.X, e.Y)
+        If indexOfItemUnderMouseToDrag = ListBox.NoMatches Then
+            dragBoxFromMouseDown = Rectangle.Empty
+        Else
+            Dim dragSize As Size = SystemInformation.DragSize
+            dragBoxFromMouseDown = New Rectangle(New Point(e.X - dragSize.Width \ 2, e.Y - dragSize.Height \ 2), dragSize)
+        End If
+    End Sub
+
     Private Sub lbVisible_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lbVisible.MouseMove
         Dim dropEffect As DragDropEffects
 

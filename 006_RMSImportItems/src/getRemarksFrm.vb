@@ -1,6 +1,6 @@
 Imports draleRex.lorriLor
 Imports draleRex.evvaRoModule
-Imports draleRex.ErrorMod
+Imports RMSImportItems.ErrorMod
 Imports System.Reflection.MethodBase
 
 ''' <summary>

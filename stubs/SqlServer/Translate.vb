@@ -298,6 +298,15 @@ Partial Public Class Session
                 Dim nts As New List(Of Tok)(ts)
                 If Not nts(1).Iss("INTO") Then nts.Insert(1, NewTok(TK.Word, "INTO"))
                 If FindTop(nts, 2, "EXEC", "EXECUTE") > 0 Then Throw New SqlError(50000, "INSERT ... EXEC is not supported by the SQL Server stand-in.")
+                ' Prefixes in the column list (INSERT INTO t (x.c) ...) are ignored, as SQL Server does.
+                Dim k = 2
+                ReadObjName(nts, k)
+                If k + 1 < nts.Count AndAlso nts(k).IsSym("(") AndAlso Not nts(k + 1).Iss("SELECT") Then
+                    Dim e = Match(nts, k), j = k + 1
+                    While j < e
+                        If nts(j).IsName AndAlso nts(j + 1).IsSym(".") Then nts.RemoveRange(j, 2) : e -= 2 Else j += 1
+                    End While
+                End If
                 text = Sql(nts, sc, used)
             Case "DELETE" : text = DeleteSql(ts, sc, used)
             Case Else : text = UpdateSql(ts, sc, used)

@@ -49,12 +49,19 @@ Public Class UiScript
                                                  End Function)
     End Function
 
-    ''' <summary>Waits for a file dialog and chooses path in it, as a user types it and clicks.</summary>
+    ''' <summary>
+    ''' Waits for a file dialog and chooses path in it, as a user types it and clicks. Mono's dialog
+    ''' draws the folder's image thumbnails on a thread of its own, and closing it before they are
+    ''' done can deadlock, so the dialog is left two seconds first.
+    ''' </summary>
     Public Function ChooseFile(ByVal path As String) As UiScript
+        Dim shown As Integer = 0
         Return Do_("file dialog for " & path, Function(f)
                                                   Dim name As ComboBox = FindAll(Of ComboBox)(f).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
                                                   Dim ok As Button = FindAll(Of Button)(f).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Open" OrElse b.Text.Replace("&", "") = "Save")
                                                   If name Is Nothing OrElse ok Is Nothing OrElse Not f.GetType().FullName.Contains("DialogForm") Then Return False
+                                                  shown += 1
+                                                  If shown < 20 Then Return False
                                                   name.Text = path
                                                   f.BeginInvoke(New MethodInvoker(AddressOf ok.PerformClick))
                                                   Return True

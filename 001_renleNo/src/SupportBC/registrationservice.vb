@@ -13,7 +13,7 @@ Namespace SupportBC
         Inherits SoapHttpClientProtocol
 
         Public Sub New()
-            Url = My.Settings.renleNo_MibeVel_registrationservice
+            Url = My.MySettings.Default.renleNo_MibeVel_registrationservice
         End Sub
 
         ''' <summary>Registers the application; 1 is success, -1 to -5 name the refusal.</summary>

@@ -24,5 +24,15 @@ Namespace My
                 Return CType(Me("draleRex_BRARATIAWeb_Service"), String)
             End Get
         End Property
+
+        ''' <summary>The registration service of the licence check (linked from 001); it points at this machine too.</summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl), _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://localhost:9/online/registrationservice.asmx")> _
+        Public ReadOnly Property renleNo_MibeVel_registrationservice() As String
+            Get
+                Return CType(Me("renleNo_MibeVel_registrationservice"), String)
+            End Get
+        End Property
     End Class
 End Namespace
