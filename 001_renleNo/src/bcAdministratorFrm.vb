@@ -1077,24 +1077,25 @@ Public Class BCAdministratorFrm
     ''' </summary>
     Private Sub btnExecute_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExecute.Click
         Dim ResultLog As String
-        ' ExecuteScripts resets FileLog on each run, so the logs of the earlier count and both
-        ' runs are gathered here and put back into FileLog at the end.
+        ' The logs of the earlier count and of each run that happens are gathered here and put
+        ' back into FileLog at the end; a run that stops early leaves FileLog empty.
         ResultLog = FileLog
+        FileLog = String.Empty
         If rbStore.Checked AndAlso (txtServerOffline.Text <> String.Empty AndAlso txtDatabaseOffline.Text <> String.Empty AndAlso txtUserNameOffline.Text <> String.Empty) Then
             SetRegistryKeyApp(False)
             If TestConnectionOffline(False) Then
                 tempConnectionIsPrimary = False
                 ExecuteScripts()
+                ResultLog &= FileLog
             End If
         End If
-        ResultLog &= FileLog
         ' The key is set before the test because a passing test writes the fields to RegKeyApp.
         SetRegistryKeyApp(True)
         If TestConnection(False) Then
             tempConnectionIsPrimary = True
             ExecuteScripts()
+            ResultLog &= vbCrLf & FileLog
         End If
-        ResultLog &= vbCrLf & FileLog
 
         FileLog = ResultLog
     End Sub
@@ -1214,6 +1215,7 @@ Public Class BCAdministratorFrm
                 Dim suffix As String = String.Empty
                 baseKey = Registry.LocalMachine.OpenSubKey(RMSHookRegKey, True)
                 baseKey.SetValue("Count", CNull(lvHooks.Items.Count))
+                baseKey.Close()
                 baseKey = Nothing
                 For iloop As Integer = 0 To 29
                     suffix = Microsoft.VisualBasic.Right("000" & iloop, 3)

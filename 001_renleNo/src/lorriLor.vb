@@ -536,6 +536,8 @@ Public Module lorriLor
           End If
           BCAdminFrm.Dispose()
           If FormCanceled Then Exit Do
+          ' The form reads the offline key as well, so the connection asked for is chosen again.
+          _ConnectionIsPrimary = ConnectionIsPrimary
           GetConnectionInformation(_DBSO)
           DB = New SQLClass(_DBSO)
         Loop

@@ -604,7 +604,9 @@ Public Module lorriLor
 
                     If cancelled Then Exit While
 
-                    'Set Database values
+                    'Set Database values; the form reads the offline key as well, so the
+                    'connection asked for is chosen again
+                    _ConnectionIsPrimary = ConnectionIsPrimary
                     GetConnectionInformation(_SQLObject)
                     DB = New SQLClass(_SQLObject)
                 End While

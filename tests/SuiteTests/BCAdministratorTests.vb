@@ -32,7 +32,7 @@ Module BCAdministratorTests
         Registry.LocalMachine.DeleteSubKeyTree(draleRex.BCRegKeyRMSOffline, False)
     End Sub
 
-    Private Sub Fill(ByVal f As Form, ByVal database As String, ByVal pass As String, Optional ByVal suffix As String = "")
+    Public Sub Fill(ByVal f As Form, ByVal database As String, ByVal pass As String, Optional ByVal suffix As String = "")
         Ctl(Of TextBox)(f, "txtServer" & suffix).Text = TestDb.Server
         Ctl(Of TextBox)(f, "txtDatabase" & suffix).Text = database
         Ctl(Of TextBox)(f, "txtUserName" & suffix).Text = TestDb.User
@@ -138,7 +138,7 @@ Module BCAdministratorTests
     ''' <summary>
     ''' A program's Restore scripts (.EBC, encrypted) run batch by batch on GO lines; a file that
     ''' does not decrypt fails and is logged; the log shows in LogFrm; a single plain script runs;
-    ''' a missing script is refused.
+    ''' a missing script is refused; the log shows each run once.
     ''' </summary>
     Public Sub TestSqlObjectsRunScripts()
         TestDb.SaveConnection(draleRex.BCRegKeyRMS, "STORE1")
@@ -153,7 +153,7 @@ Module BCAdministratorTests
         File.WriteAllText(scripts & "\3.EBC", "not encrypted")
         Dim plain As String = Path.Combine(Path.GetTempPath(), "bcScriptThree.sql")
         File.WriteAllText(plain, "CREATE TABLE bcScriptThree (ID int)" & vbCrLf & "GO" & vbCrLf)
-        Dim status As String = Nothing, log As String = Nothing, singleStatus As String = Nothing
+        Dim status As String = Nothing, log As String = Nothing, singleStatus As String = Nothing, lastLog As String = Nothing
         Dim script As New UiScript
         script.OnForm(Of draleRex.BCAdministratorFrm)(
             Sub(f)
@@ -168,12 +168,8 @@ Module BCAdministratorTests
             Sub(f)
                 status = Ctl(Of Label)(f, "lblStatus").Text
                 Ctl(Of Button)(f, "btnViewLog").PerformClick()
-            End Sub) _
-            .OnForm(Of draleRex.LogFrm)(
-            Sub(f)
-                log = Ctl(Of TextBox)(f, "txtLog").Text
-                Ctl(Of Button)(f, "btnOK").PerformClick()
-            End Sub) _
+            End Sub)
+        ReadLog(script, Sub(text) log = text) _
             .OnForm(Of draleRex.BCAdministratorFrm)(
             Sub(f)
                 Ctl(Of RadioButton)(f, "rbSOSingleScript").Checked = True
@@ -186,8 +182,10 @@ Module BCAdministratorTests
                 Ctl(Of TextBox)(f, "txtSOScriptFullPath").Text = plain
                 Ctl(Of Button)(f, "btnExecute").PerformClick()
                 singleStatus = Ctl(Of Label)(f, "lblStatus").Text
-                f.Close()
+                Ctl(Of Button)(f, "btnExecute").PerformClick()
+                Ctl(Of Button)(f, "btnViewLog").PerformClick()
             End Sub)
+        ReadLog(script, Sub(text) lastLog = text).OnForm(Of draleRex.BCAdministratorFrm)(Sub(f) f.Close())
         RunAdministrator(script)
         AreEqual("2 of 3 scripts executed successfully.", status, "status")
         Check(log.Contains("1.EBC executed successfully") AndAlso log.Contains("2.EBC executed successfully") AndAlso Not log.Contains("3.EBC executed successfully"), "log: " & log)
@@ -195,7 +193,16 @@ Module BCAdministratorTests
         AreEqual(0, CInt(TestDb.Exec("STORE1", "SELECT COUNT(*) FROM bcScriptTwo")), "second script")
         AreEqual("Script executed successfully.", singleStatus, "single script")
         AreEqual(0, CInt(TestDb.Exec("STORE1", "SELECT COUNT(*) FROM bcScriptThree")), "single script ran")
+        AreEqual(2, lastLog.Split(New String() {"bcScriptThree.sql processing"}, StringSplitOptions.None).Length - 1, "two runs, each logged once: " & lastLog)
     End Sub
+    ''' <summary>Reads the text that View Log shows, then closes it.</summary>
+    Private Function ReadLog(ByVal script As UiScript, ByVal read As Action(Of String)) As UiScript
+        Return script.OnForm(Of draleRex.LogFrm)(Sub(f)
+                                                    read(Ctl(Of TextBox)(f, "txtLog").Text)
+                                                    Ctl(Of Button)(f, "btnOK").PerformClick()
+                                                End Sub)
+    End Function
+
     Private Sub ClickLink(ByVal f As Form, ByVal name As String)
         Dim link As LinkLabel = Ctl(Of LinkLabel)(f, name)
         GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(link, New Object() {New LinkLabelLinkClickedEventArgs(link.Links(0))})

@@ -71,6 +71,26 @@ Module StorePurgeTests
                                           Count("PURGEITEMS", "SELECT COUNT(*) FROM Alias"), Count("PURGEITEMS", "SELECT COUNT(*) FROM Alias WHERE Alias = 'NEW-1'")), "items and aliases left")
     End Sub
 
+    ''' <summary>
+    ''' With no connection saved, a store start prompts once: after a passing Test and Exit the
+    ''' purge form opens in the same start.
+    ''' </summary>
+    Public Sub TestPromptConnectsInOneStart()
+        Registry.LocalMachine.DeleteSubKeyTree(renleNo.lorriLor.BCRegKeyRMS, False)
+        Registry.LocalMachine.DeleteSubKeyTree(renleNo.lorriLor.BCRegKeyRMSOffline, False)
+        Dim script As New UiScript
+        script.OnForm(Of RMS_StorePurge.StoreHQFrm)(Sub(f) UiScript.Ctl(Of Button)(f, "btnStore").PerformClick()) _
+            .OnForm(Of renleNo.BCAdministratorFrm)(Sub(f)
+                                                       BCAdministratorTests.Fill(f, "PURGEPROMPT", TestDb.Password)
+                                                       UiScript.Ctl(Of Button)(f, "btnTest").PerformClick()
+                                                   End Sub) _
+            .Answer("Connection succeeded", DialogResult.OK) _
+            .OnForm(Of renleNo.BCAdministratorFrm)(Sub(f) UiScript.Ctl(Of Button)(f, "btnExit").PerformClick()) _
+            .Answer("exit", DialogResult.Yes) _
+            .OnForm(Of RMS_StorePurge.PurgeFrm)(Sub(f) f.Close())
+        RunPurge(script)
+    End Sub
+
     ''' <summary>Cancel on the type question, or on the connection prompt, ends the program untouched.</summary>
     Public Sub TestCancelEndsPurge()
         Dim script As New UiScript
