@@ -26,12 +26,13 @@ Public Class EditBoxSerialNumber
     End Property
 
     ''' <summary>
-    ''' True when this box holds the key that answers Key1: a key of the right format that is not
-    ''' Key1 itself.
+    ''' True when this box holds the vendor's answer to Key1. How that answer follows from Key1 is
+    ''' not in this code, so no key can be checked here and every key is refused, as the
+    ''' registration service that is not here refuses.
     ''' </summary>
     Default ReadOnly Property IsAnswerTo(ByVal Key1 As String) As Boolean
         Get
-            Return ValidateText() AndAlso Text <> Key1
+            Return False
         End Get
     End Property
 End Class

@@ -24,8 +24,8 @@ Public Class RegistrationFrmManual
         ' The check letter is appended here, so the read-only box shows the serial plus one
         ' character, matching the final single-character group of the mask.
         _SerialNumber = SerialWithCheckDigit(SerialNumber)
-        txtSerialNumber.Text = _SerialNumber.ToUpper
         txtSerialNumber.Mask = "AAAA-AAAA-AAAA-AAAA-A"
+        txtSerialNumber.Text = _SerialNumber.ToUpper
     End Sub
 
     Private Sub RegistrationFrmManual_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

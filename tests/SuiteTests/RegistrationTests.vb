@@ -76,30 +76,43 @@ Module RegistrationTests
     End Sub
 
     ''' <summary>
-    ''' Phone activation keeps activation key 1 between openings and refuses a key 2 that repeats
-    ''' key 1, then takes a well-formed one.
+    ''' Phone activation shows the licence code with its check letter, keeps activation key 1
+    ''' between openings and checks in order: customer name, application key, key 1, key 2
+    ''' missing, key 2 refused (the vendor's answer cannot be checked here).
     ''' </summary>
     Public Sub TestManualRegistrationChecksActivationKey()
         AreEqual("", lorriLor.Initialize(False, "Tool"), "initialize")
         Dim appGuid As String = Guid.NewGuid().ToString
-        Dim key1 As String = Nothing, key1Again As String = Nothing
-        Dim frm As New RegistrationFrmManual("ABCD1234", appGuid)
+        Dim code As String = Nothing, key1 As String = Nothing, key1Again As String = Nothing
+        Dim frm As New RegistrationFrmManual("ABCD1234EFGH5678", appGuid)
         Dim script As New UiScript
         script.OnForm(Of RegistrationFrmManual)(Sub(f)
-                                                    UiScript.Ctl(Of TextBox)(f, "txtCustomerName").Text = "Corner Store"
-                                                    UiScript.Ctl(Of EditBoxSerialNumber)(f, "txtApplicationKey").Text = SerialNumberClass.GenerateRandom()
-                                                    key1 = UiScript.Ctl(Of EditBoxSerialNumber)(f, "txtActivationKey1").Text
-                                                    UiScript.Ctl(Of EditBoxSerialNumber)(f, "txtActivationKey2").Text = key1
+                                                    code = UiScript.Ctl(Of MaskedTextBox)(f, "txtSerialNumber").Text
                                                     Click(f, "btnOK")
                                                 End Sub) _
-            .Answer("Activation key 2 is not valid", DialogResult.OK) _
+            .Answer("Enter customer name.", DialogResult.OK) _
+            .OnForm(Of RegistrationFrmManual)(Sub(f)
+                                                  UiScript.Ctl(Of TextBox)(f, "txtCustomerName").Text = "Corner Store"
+                                                  UiScript.Ctl(Of EditBoxSerialNumber)(f, "txtApplicationKey").Text = "ABCDABCDABCDABCD"
+                                                  Click(f, "btnOK")
+                                              End Sub) _
+            .Answer("Application key is not valid.", DialogResult.OK) _
+            .OnForm(Of RegistrationFrmManual)(Sub(f)
+                                                  UiScript.Ctl(Of EditBoxSerialNumber)(f, "txtApplicationKey").Text = SerialNumberClass.GenerateRandom()
+                                                  key1 = UiScript.Ctl(Of EditBoxSerialNumber)(f, "txtActivationKey1").Text
+                                                  Click(f, "btnOK")
+                                              End Sub) _
+            .Answer("Enter activation key 2.", DialogResult.OK) _
             .OnForm(Of RegistrationFrmManual)(Sub(f)
                                                   UiScript.Ctl(Of EditBoxSerialNumber)(f, "txtActivationKey2").Text = SerialNumberClass.GenerateRandom()
                                                   Click(f, "btnOK")
                                               End Sub) _
+            .Answer("Activation key 2 is not valid.", DialogResult.OK) _
+            .OnForm(Of RegistrationFrmManual)(Sub(f) Click(f, "btnCancel")) _
             .Run(Sub() frm.ShowDialog())
-        AreEqual(DialogResult.OK, frm.DialogResult, "result")
-        Dim again As New RegistrationFrmManual("ABCD1234", appGuid)
+        AreEqual("ABCD-1234-EFGH-5678-C", code, "licence code with its check letter")
+        AreEqual(DialogResult.Cancel, frm.DialogResult, "result")
+        Dim again As New RegistrationFrmManual("ABCD1234EFGH5678", appGuid)
         script = New UiScript
         script.OnForm(Of RegistrationFrmManual)(Sub(f)
                                                     key1Again = UiScript.Ctl(Of EditBoxSerialNumber)(f, "txtActivationKey1").Text
