@@ -35,8 +35,8 @@ DROP TABLE #FileItems
 GO
 IF object_id('bcIDL_ExecuteCreateWorksheet') IS NOT NULL DROP PROCEDURE bcIDL_ExecuteCreateWorksheet
 GO
--- One worksheet per store of bcIDL_StoreOrder, effective from @EffectiveDate, with an entry for
--- each item of this computer's list that has a quantity in that store's column.
+-- One worksheet for each store of bcIDL_StoreOrder whose column in this computer's list has at
+-- least one quantity, effective from @EffectiveDate, with an entry for each such item.
 CREATE PROCEDURE bcIDL_ExecuteCreateWorksheet @EffectiveDate datetime, @Computer nvarchar(50)
 AS
 SET NOCOUNT ON
@@ -48,15 +48,19 @@ BEGIN
   SELECT @StoreID = StoreID, @TypeID = TypeID FROM bcIDL_StoreOrder WHERE ColumnOrder = @ColumnOrder
   IF @StoreID IS NOT NULL
   BEGIN
-    INSERT INTO Worksheet (Style, Title, EffectiveDate) VALUES (@TypeID, 'Distribution List', @EffectiveDate)
-    SET @WorksheetID = @@IDENTITY
-    INSERT INTO WorksheetStore (WorksheetID, StoreID) VALUES (@WorksheetID, @StoreID)
-    INSERT INTO WorksheetEntry (WorksheetID, StoreID, ItemID, Quantity)
-    SELECT @WorksheetID, @StoreID, ItemID, Quantity FROM
-      (SELECT ItemID, CASE @ColumnOrder WHEN 1 THEN Col1 WHEN 2 THEN Col2 WHEN 3 THEN Col3 WHEN 4 THEN Col4 WHEN 5 THEN Col5
+    SELECT ItemID, CASE @ColumnOrder WHEN 1 THEN Col1 WHEN 2 THEN Col2 WHEN 3 THEN Col3 WHEN 4 THEN Col4 WHEN 5 THEN Col5
          WHEN 6 THEN Col6 WHEN 7 THEN Col7 WHEN 8 THEN Col8 WHEN 9 THEN Col9 ELSE Col10 END AS Quantity
-       FROM bcIDL_TmpDistribution WHERE Computer = @Computer) q
-    WHERE Quantity <> 0
+      INTO #Entries FROM bcIDL_TmpDistribution WHERE Computer = @Computer
+    DELETE FROM #Entries WHERE Quantity = 0
+    IF EXISTS (SELECT * FROM #Entries)
+    BEGIN
+      INSERT INTO Worksheet (Style, Title, EffectiveDate) VALUES (@TypeID, 'Distribution List', @EffectiveDate)
+      SET @WorksheetID = @@IDENTITY
+      INSERT INTO WorksheetStore (WorksheetID, StoreID) VALUES (@WorksheetID, @StoreID)
+      INSERT INTO WorksheetEntry (WorksheetID, StoreID, ItemID, Quantity)
+      SELECT @WorksheetID, @StoreID, ItemID, Quantity FROM #Entries
+    END
+    DROP TABLE #Entries
   END
   SET @ColumnOrder = @ColumnOrder + 1
 END

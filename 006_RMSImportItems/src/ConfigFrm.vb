@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Options: the program's settings (bcVarsCls, read from My.Settings) in a property grid; OK saves
-''' them to My.Settings, Cancel leaves them as they were.
+''' them to My.Settings and hands them to the program (MainModule.bcVars), so they take effect at
+''' once; Cancel leaves them as they were.
 ''' </summary>
 Public Class ConfigFrm
     Inherits Form
@@ -27,6 +28,7 @@ Public Class ConfigFrm
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs)
         Vars.SaveValues()
+        MainModule.bcVars = Vars
         DialogResult = DialogResult.OK
     End Sub
 End Class

@@ -178,10 +178,12 @@ Module DistributionListTests
 
     ''' <summary>
     ''' Post after an import: a cancelled effective date posts nothing; a confirmed one makes one
-    ''' worksheet per store of bcIDL_StoreOrder, with that store's non-zero quantities.
+    ''' worksheet for each store of bcIDL_StoreOrder with a quantity, holding that store's non-zero
+    ''' quantities, and none for a third store that the file gives no quantity.
     ''' </summary>
     Public Sub TestPostCreatesWorksheets()
         Prepare()
+        TestDb.Exec("HQDB", "INSERT INTO bcIDL_StoreOrder (ColumnOrder, StoreID, TypeID) VALUES (3, 9, 2)")
         Dim name As String = DistributionFile("DL-001|3|5", "DL-002|0|2")
         Dim afterCancel As Integer = -1
         Dim script As New UiScript

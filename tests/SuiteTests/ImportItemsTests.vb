@@ -598,8 +598,8 @@ Module ImportItemsTests
 
     ''' <summary>
     ''' The status bar shows the computer and the server and database; About opens the splash,
-    ''' which a click closes; Options shows the settings and saves them on OK, and the next run
-    ''' follows them (no welcome page, a zero price allowed).
+    ''' which a click closes; Options shows the settings and saves them on OK; the next Validate
+    ''' follows them (a zero price allowed), and so does the next run (no welcome page).
     ''' </summary>
     Public Sub TestStatusAboutAndOptions()
         Const db As String = "NIOPTIONS"
@@ -624,19 +624,21 @@ Module ImportItemsTests
                                       v.BlockItemWithZeroPrice = False
                                       v.DisplayTabWelcome = False
                                       Click(f, "btnOK")
-                                  End Sub)
+                                  End Sub) _
+            .OnForm(Of CreateItemsFrm)(Sub(f)
+                                           Click(f, "btnNext")
+                                           Click(f, "btnValidate")
+                                           status = Convert.ToString(Grid(f, "GridItems").GetDataRows()(0).Cells("ItemStatus").Value)
+                                       End Sub)
         RunWizard(db, ThenExit(script))
         script = New UiScript
-        script.OnForm(Of CreateItemsFrm)(Sub(f)
-                                             firstTab = CType(UiScript.Ctl(Of Control)(f, "tabWizard"), Janus.Windows.UI.Tab.UITab).SelectedTab.Key
-                                             status = Convert.ToString(Grid(f, "GridItems").GetDataRows()(0).Cells("ItemStatus").Value)
-                                         End Sub)
+        script.OnForm(Of CreateItemsFrm)(Sub(f) firstTab = CType(UiScript.Ctl(Of Control)(f, "tabWizard"), Janus.Windows.UI.Tab.UITab).SelectedTab.Key)
         RunWizard(db, ThenExit(script))
         AreEqual(ThisComputer & "|" & TestDb.Server & " - " & db, panels, "status bar")
         AreEqual("Version " & Host.GetName().Version.ToString(), about, "about")
         Check(shownBlock, "Options shows the saved settings")
         AreEqual("Items", firstTab, "no welcome page")
-        AreEqual("0", status, "a zero price allowed")
+        AreEqual("0", status, "a zero price allowed at once")
     End Sub
 
     ''' <summary>Errors in the form's steps are reported through ErrorMod with the step's name.</summary>
