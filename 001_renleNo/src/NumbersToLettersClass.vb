@@ -92,11 +92,11 @@ Public Class NumbersToLettersClass
         Inicializar()
 
         Dim Letra As String = ""
+        Dim Unidad As String = Moneda
         If Numero >= 1 And Numero < 2 Then
             Letra = "un "
-            ' This replaces Moneda on the instance, so later calls on the same object also print
-            ' "peso ".
-            Moneda = "peso "
+            ' The singular holds for this call only; the instance keeps the caller's currency.
+            Unidad = "peso "
 
         Else
 
@@ -164,7 +164,7 @@ Public Class NumbersToLettersClass
                 If Numero < 10000000.0 And Numero >= 1000000.0 Then
 
                     If Int(Numero / 1000000.0) = 1.0 Then
-                        Letra = Letra & If(Letra = "", " un millón ", "un millones ")
+                        Letra = Letra & If(Letra = "", "un millón ", "un millones ")
                     Else
                         Letra = Letra & Unidades(Int(Numero / 1000000.0))
                         Letra = Letra & " millones "
@@ -283,13 +283,13 @@ Public Class NumbersToLettersClass
 
             ' Format with "00" rounds to whole cents, so 12.35 becomes "35/100" even though the
             ' subtraction leaves 0.3499... in binary.
-            GetSpanishWords = Letra + " " + Moneda + " " + Format(Decimales * 100, "00") + "/100 M.N."
+            GetSpanishWords = Letra + " " + Unidad + " " + Format(Decimales * 100, "00") + "/100 M.N."
 
         ElseIf Letra <> "Error en Conversión a Letras" And Len(Trim(Letra)) > 0 Then
 
             ' Only reached for non-empty text without cents; an empty result or the error text is
             ' returned as it stands.
-            GetSpanishWords = Letra + " " + Moneda + "  00/100 M.N."
+            GetSpanishWords = Letra + " " + Unidad + "  00/100 M.N."
 
         Else
             GetSpanishWords = Letra

@@ -10,7 +10,8 @@ Module LibraryCallTests
 
     ''' <summary>
     ''' A hundreds group with nothing below it keeps its scale word, one million after other words is
-    ''' plural, English keeps the cents; a billion or more is refused and zero is "zero".
+    ''' plural and alone takes the capital, one peso is singular for that call only, English keeps the
+    ''' cents; a billion or more is refused and zero is "zero".
     ''' </summary>
     Public Sub TestNumbersInWordsScalesAndCents()
         Dim words As New renleNo.NumbersToLettersClass("pesos")
@@ -18,6 +19,8 @@ Module LibraryCallTests
         AreEqual("trescientos millones quinientos mil  pesos  00/100 M.N.", words.GetSpanishWords(300500000, False), "300500000")
         AreEqual("veinte y un millones  pesos  00/100 M.N.", words.GetSpanishWords(21000000, False), "21000000")
         AreEqual("Error en Conversión a Letras", words.GetSpanishWords(1000000000.0, False), "a billion")
+        AreEqual("un  peso   00/100 M.N.|cinco pesos  00/100 M.N.", words.GetSpanishWords(1, False) & "|" & words.GetSpanishWords(5, False), "one, then five on the same object")
+        AreEqual("Un millón  pesos  00/100 M.N.", words.GetSpanishWords(1000000, True), "one million, capital")
         AreEqual("twelve and 75/100|50/100|zero", String.Join("|", words.GetEnglishWords(12.75), words.GetEnglishWords(0.5), words.GetEnglishWords(0)), "English")
     End Sub
 
