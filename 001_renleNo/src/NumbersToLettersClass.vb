@@ -104,10 +104,10 @@ Public Class NumbersToLettersClass
             Do
 
 
-                ' At a billion or more the text becomes the error message, and Numero and
-                ' Decimales are zeroed so the loop ends and that message is returned without a
-                ' currency or fraction.
-                If Numero >= 1000000000.0 Then
+                ' At a billion or more, or below zero, the text becomes the error message, and
+                ' Numero and Decimales are zeroed so the loop ends and that message is returned
+                ' without a currency or fraction.
+                If Numero >= 1000000000.0 Or Numero < 0 Then
 
                     Letra = "Error en Conversión a Letras"
                     Numero = 0.0

@@ -53,12 +53,13 @@ Public Class SQLClass
             '
             '
             '
-            Return "database=" & _SQLObject.Database &
-                   ";server=" & _SQLObject.Server &
-                   ";User ID=" & _SQLObject.Username &
-                   ";Connect Timeout=" & _SQLObject.Timeout &
-                   ";Password=" & _SQLObject.Password &
-                   ""
+            Return New SqlClient.SqlConnectionStringBuilder With {
+                   .InitialCatalog = _SQLObject.Database,
+                   .DataSource = _SQLObject.Server,
+                   .UserID = _SQLObject.Username,
+                   .ConnectTimeout = _SQLObject.Timeout,
+                   .Password = If(_SQLObject.Password, "")
+                   }.ConnectionString
         End Get
     End Property
 
@@ -143,10 +144,12 @@ Public Class SQLClass
                 Return False
             End If
             '
-            ConnectionString = "database=" & dbDatabase &
-                                ";server=" & dbServer &
-                                ";User ID=" & dbUser &
-                                ";Connect Timeout=10;Password=" & dbPassword
+            ConnectionString = New SqlClient.SqlConnectionStringBuilder With {
+                                .InitialCatalog = dbDatabase,
+                                .DataSource = dbServer,
+                                .UserID = dbUser,
+                                .ConnectTimeout = 10, .Password = If(dbPassword, "")
+                                }.ConnectionString
             '
             dbConnection = New System.Data.SqlClient.SqlConnection(ConnectionString)
             dbConnection.Open()

@@ -328,6 +328,7 @@ Public Class BCAdministratorFrm
                 TestConnection = False
             End If
         Catch ex As Exception
+            TestConnection = False
             MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         lblInvalid.Visible = Not TestConnection
@@ -454,6 +455,7 @@ Public Class BCAdministratorFrm
             End If
 
         Catch ex As Exception
+            TestConnectionOffline = False
             MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         lblInvalidOffline.Visible = Not TestConnectionOffline
@@ -928,6 +930,7 @@ Public Class BCAdministratorFrm
                 Dim ms As MemoryStream
                 tempBool = True
                 tempString = objEncrypt.Decrypt(RdReader.ReadToEnd, tempBool)
+                RdReader.Close()
                 If Not tempBool Then Throw New Security.Cryptography.CryptographicException()
                 ms = New MemoryStream(System.Text.Encoding.ASCII.GetBytes(tempString))
                 RdReader = New StreamReader(ms)
@@ -1176,6 +1179,7 @@ Public Class BCAdministratorFrm
                     lvHook.SubItems.Add(CNull(regBaseKey.GetValue("Caption")))
                     lvHooks.Items.Add(lvHook)
                 End If
+                regBaseKey.Close()
             Else
                 Me.lvHooks.Items.Clear()
                 DisableHooks()

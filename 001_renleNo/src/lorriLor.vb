@@ -120,7 +120,7 @@ Public Module lorriLor
         Else
           ' When the key is missing, write access is tested by creating the key and deleting it
           ' again, so the check leaves the registry as it found it.
-          RegEdit = regKey.CreateSubKey(SubKey)
+          regKey.CreateSubKey(SubKey).Close()
           RegEdit = regKey.OpenSubKey(SubKey, True)
           regKey.DeleteSubKey(SubKey, False)
         End If
@@ -158,7 +158,7 @@ Public Module lorriLor
       If Editable Then
         RegEdit = Registry.LocalMachine.OpenSubKey(ProgramKey, True)
         If RegEdit Is Nothing Then
-          RegEdit = Registry.LocalMachine.CreateSubKey(ProgramKey)
+          Registry.LocalMachine.CreateSubKey(ProgramKey).Close()
           RegEdit = Registry.LocalMachine.OpenSubKey(ProgramKey, True)
         End If
         With RegEdit
@@ -189,7 +189,7 @@ Public Module lorriLor
       If Editable Then
         RegEdit = Registry.LocalMachine.OpenSubKey(ProgramKey, True)
         If RegEdit Is Nothing Then
-          RegEdit = Registry.LocalMachine.CreateSubKey(ProgramKey)
+          Registry.LocalMachine.CreateSubKey(ProgramKey).Close()
           RegEdit = Registry.LocalMachine.OpenSubKey(ProgramKey, True)
         End If
         With RegEdit
@@ -218,7 +218,7 @@ Public Module lorriLor
       If Editable Then
         RegEdit = Registry.LocalMachine.OpenSubKey(ProgramKey, True)
         If RegEdit Is Nothing Then
-          RegEdit = Registry.LocalMachine.CreateSubKey(ProgramKey)
+          Registry.LocalMachine.CreateSubKey(ProgramKey).Close()
           RegEdit = Registry.LocalMachine.OpenSubKey(ProgramKey, True)
         End If
         With RegEdit
@@ -264,15 +264,15 @@ Public Module lorriLor
       _SQLObject.Username = String.Empty
       _SQLObject.Password = String.Empty
       _SQLObject.Timeout = 0
-      ' Opens read-only when not editable. If the key is also missing, RegEdit stays Nothing, the
-      ' next read throws, and the exception text is returned.
+      ' Opens read-only when not editable. If the key is also missing, every field stays blank.
       RegEdit = Registry.LocalMachine.OpenSubKey(ProgramKey, Editable)
       If RegEdit Is Nothing Then
         If Editable Then
-          RegEdit = Registry.LocalMachine.CreateSubKey(ProgramKey)
+          Registry.LocalMachine.CreateSubKey(ProgramKey).Close()
           RegEdit = Registry.LocalMachine.OpenSubKey(ProgramKey, True)
         End If
       End If
+      If RegEdit Is Nothing Then Return My.Resources.Strings.Msg_Config_BlankServerName
       ' A missing value becomes Nothing. It is written back as empty only when editable. VB
       ' compares Nothing equal to String.Empty, so the blank checks below still catch it.
       _SQLObject.Server = CStr(RegEdit.GetValue("Server"))
@@ -349,10 +349,11 @@ Public Module lorriLor
       RegEdit = Registry.LocalMachine.OpenSubKey(ProgramKey, Editable)
       If RegEdit Is Nothing Then
         If Editable Then
-          RegEdit = Registry.LocalMachine.CreateSubKey(ProgramKey)
+          Registry.LocalMachine.CreateSubKey(ProgramKey).Close()
           RegEdit = Registry.LocalMachine.OpenSubKey(ProgramKey, True)
         End If
       End If
+      If RegEdit Is Nothing Then Return My.Resources.Strings.Msg_Config_BlankServerName
       _DBSO.Server = CStr(RegEdit.GetValue("Server"))
       If _DBSO.Server Is Nothing Then
         If Editable Then
@@ -454,6 +455,7 @@ Public Module lorriLor
       Dim key As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Retail Management System\Store Operations\POSUser\Register", False)
       If Not key Is Nothing Then
         MyRegisterNumber = CInt(ValInt(key.GetValue("Number")))
+        key.Close()
       End If
     Catch ex As Exception
       MessageBox.Show(ex.Message, PName, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -477,7 +479,7 @@ Public Module lorriLor
       _ConnectionIsPrimary = ConnectionIsPrimary
       If InitializeSQLObject Then
         Dim _DBSO As SQLParameters = Nothing
-        GetConnectionInformation(_DBSO)
+        Initialize = GetConnectionInformation(_DBSO)
         DB = New SQLClass(_DBSO)
         ' Store Operation also loads the offline connection. The flag is cleared so that
         ' GetConnectionInformation reads the offline key, then restored. Moving the restore
@@ -492,7 +494,8 @@ Public Module lorriLor
         End If
       End If
     Catch ex As Exception
-      ' Errors are returned as text, and an empty string means success.
+      ' Errors are returned as text, as is a missing or blank connection setting, and an empty
+      ' string means success.
       Return (ex.Message)
     Finally
     End Try

@@ -43,7 +43,7 @@ Public Class SQLClass
                 Return ""
             Else
                 ' Uses the stored Timeout, unlike TestConnection's fixed 10 seconds.
-                Return "database=" & _SQLObject.Database & ";server=" & _SQLObject.Server & ";User ID=" & _SQLObject.Username & ";Connect Timeout=" & _SQLObject.Timeout & ";Password=" & _SQLObject.Password
+                Return New SqlConnectionStringBuilder With {.InitialCatalog = _SQLObject.Database, .DataSource = _SQLObject.Server, .UserID = _SQLObject.Username, .ConnectTimeout = _SQLObject.Timeout, .Password = If(_SQLObject.Password, "")}.ConnectionString
             End If
         End Get
     End Property
@@ -101,9 +101,9 @@ Public Class SQLClass
             If dbServer = "" Or dbDatabase = "" Or dbUser = "" Then
                 Result = False
             Else
-                Dim ConString As String = "database=" & dbDatabase & ";server=" & dbServer & _
-                                          ";User ID=" & dbUser & ";Connect Timeout=10" & _
-                                          ";Password=" & dbPassword
+                Dim ConString As String = New SqlConnectionStringBuilder With {.InitialCatalog = dbDatabase, .DataSource = dbServer, _
+                                          .UserID = dbUser, .ConnectTimeout = 10, _
+                                          .Password = If(dbPassword, "")}.ConnectionString
                 ' The connection is opened only to test the credentials. Failures return False and
                 ' show a message only when DisplayMsg is set.
                 Dim TmpCon As New SqlClient.SqlConnection(ConString)

@@ -369,16 +369,16 @@ Public Module evvaRoModule
                 TDate = Date.Today
 
             Case "AGED 0 TO 30"
-                ' The aged buckets do not overlap and leave no gaps: 0 to 30, 31 to 61 and 62 to
-                ' 92 days back, all counted inclusively from today.
+                ' The aged buckets do not overlap and leave no gaps: 0 to 30, 31 to 60 and 61 to
+                ' 90 days back, all counted inclusively from today.
                 FDate = Date.Today.AddDays(-30)
                 TDate = Date.Today
             Case "AGED 31 TO 60"
-                FDate = Date.Today.AddDays(-61)
+                FDate = Date.Today.AddDays(-60)
                 TDate = Date.Today.AddDays(-31)
             Case "AGED 61 TO 90"
-                FDate = Date.Today.AddDays(-92)
-                TDate = Date.Today.AddDays(-62)
+                FDate = Date.Today.AddDays(-90)
+                TDate = Date.Today.AddDays(-61)
         End Select
     End Sub
 
@@ -474,9 +474,11 @@ Public Module evvaRoModule
                 ' plus 10.
                 .Width = -1
                 .Width = .Width + 10
-                If .Width < CSng(objListView.CreateGraphics().MeasureString(.Text, objListView.Font).Width) + 10 Then
-                    .Width = -2
-                End If
+                Using g As Drawing.Graphics = objListView.CreateGraphics()
+                    If .Width < CSng(g.MeasureString(.Text, objListView.Font).Width) + 10 Then
+                        .Width = -2
+                    End If
+                End Using
             End With
         Next
 

@@ -161,7 +161,7 @@ Public Module lorriLor
                     ' then deletes it. The check proves write access without leaving an empty key
                     ' behind, and the False argument keeps the delete from throwing if the key is
                     ' already gone.
-                    sKey = regKey.CreateSubKey(SubKey)
+                    regKey.CreateSubKey(SubKey).Close()
                     sKey = regKey.OpenSubKey(SubKey, True)
                     regKey.DeleteSubKey(SubKey, False)
                 End If
@@ -202,7 +202,7 @@ Public Module lorriLor
                 regKeyAppRoot = Registry.LocalMachine.OpenSubKey(sKey, True)
 
                 If regKeyAppRoot Is Nothing Then
-                    regKeyAppRoot = Registry.LocalMachine.CreateSubKey(sKey)
+                    Registry.LocalMachine.CreateSubKey(sKey).Close()
                     regKeyAppRoot = Registry.LocalMachine.OpenSubKey(sKey, True)
                 End If
 
@@ -233,7 +233,7 @@ Public Module lorriLor
                 regKeyAppRoot = Registry.LocalMachine.OpenSubKey(ProgramKey, True)
 
                 If regKeyAppRoot Is Nothing Then
-                    regKeyAppRoot = Registry.LocalMachine.CreateSubKey(ProgramKey)
+                    Registry.LocalMachine.CreateSubKey(ProgramKey).Close()
                     regKeyAppRoot = Registry.LocalMachine.OpenSubKey(ProgramKey, True)
                 End If
 
@@ -262,7 +262,7 @@ Public Module lorriLor
                 regKeyAppRoot = Registry.LocalMachine.OpenSubKey(ProgramKey, True)
 
                 If regKeyAppRoot Is Nothing Then
-                    regKeyAppRoot = Registry.LocalMachine.CreateSubKey(ProgramKey)
+                    Registry.LocalMachine.CreateSubKey(ProgramKey).Close()
                     regKeyAppRoot = Registry.LocalMachine.OpenSubKey(ProgramKey, True)
                 End If
 
@@ -320,12 +320,14 @@ Public Module lorriLor
             regKeyAppRoot = Registry.LocalMachine.OpenSubKey(sKey, editable)
             If regKeyAppRoot Is Nothing Then
                 If editable Then
-                    regKeyAppRoot = Registry.LocalMachine.CreateSubKey(sKey)
+                    Registry.LocalMachine.CreateSubKey(sKey).Close()
                     regKeyAppRoot = Registry.LocalMachine.OpenSubKey(sKey, True)
                 End If
             End If
+            ' A missing key that may not be created leaves every field blank.
+            If regKeyAppRoot Is Nothing Then Return My.Resources.Strings.Msg_Config_BlankServerName
 
-            _SQLObject.Server = regKeyAppRoot.GetValue("Server").ToString
+            _SQLObject.Server = CStr(regKeyAppRoot.GetValue("Server"))
             If _SQLObject.Server Is Nothing Then
                 If editable Then
                     regKeyAppRoot.SetValue("Server", String.Empty)
@@ -334,7 +336,7 @@ Public Module lorriLor
             End If
 
 
-            _SQLObject.Database = regKeyAppRoot.GetValue("Database").ToString
+            _SQLObject.Database = CStr(regKeyAppRoot.GetValue("Database"))
             If _SQLObject.Database Is Nothing Then
                 If editable Then
                     regKeyAppRoot.SetValue("Database", String.Empty)
@@ -342,7 +344,7 @@ Public Module lorriLor
                 End If
             End If
 
-            _SQLObject.Username = regKeyAppRoot.GetValue("Username").ToString
+            _SQLObject.Username = CStr(regKeyAppRoot.GetValue("Username"))
             If _SQLObject.Username Is Nothing Then
                 If editable Then
                     regKeyAppRoot.SetValue("Username", String.Empty)
@@ -350,7 +352,7 @@ Public Module lorriLor
                 End If
             End If
 
-            _SQLObject.Password = regKeyAppRoot.GetValue("Password").ToString
+            _SQLObject.Password = CStr(regKeyAppRoot.GetValue("Password"))
             If _SQLObject.Password Is Nothing Then
                 If editable Then
                     regKeyAppRoot.SetValue("Password", String.Empty)
@@ -406,12 +408,14 @@ Public Module lorriLor
             regKeyAppRoot = Registry.LocalMachine.OpenSubKey(ProgramKey, editable)
             If regKeyAppRoot Is Nothing Then
                 If editable Then
-                    regKeyAppRoot = Registry.LocalMachine.CreateSubKey(ProgramKey)
+                    Registry.LocalMachine.CreateSubKey(ProgramKey).Close()
                     regKeyAppRoot = Registry.LocalMachine.OpenSubKey(ProgramKey, True)
                 End If
             End If
+            ' A missing key that may not be created leaves every field blank.
+            If regKeyAppRoot Is Nothing Then Return My.Resources.Strings.Msg_Config_BlankServerName
 
-            _SQLObject.Server = regKeyAppRoot.GetValue("Server").ToString
+            _SQLObject.Server = CStr(regKeyAppRoot.GetValue("Server"))
             If _SQLObject.Server Is Nothing Then
                 If editable Then
                     regKeyAppRoot.SetValue("Server", String.Empty)
@@ -419,7 +423,7 @@ Public Module lorriLor
                 End If
             End If
 
-            _SQLObject.Database = regKeyAppRoot.GetValue("Database").ToString
+            _SQLObject.Database = CStr(regKeyAppRoot.GetValue("Database"))
             If _SQLObject.Database Is Nothing Then
                 If editable Then
                     regKeyAppRoot.SetValue("Database", String.Empty)
@@ -427,7 +431,7 @@ Public Module lorriLor
                 End If
             End If
 
-            _SQLObject.Username = regKeyAppRoot.GetValue("Username").ToString
+            _SQLObject.Username = CStr(regKeyAppRoot.GetValue("Username"))
             If _SQLObject.Username Is Nothing Then
                 If editable Then
                     regKeyAppRoot.SetValue("Username", String.Empty)
@@ -435,7 +439,7 @@ Public Module lorriLor
                 End If
             End If
 
-            _SQLObject.Password = regKeyAppRoot.GetValue("Password").ToString
+            _SQLObject.Password = CStr(regKeyAppRoot.GetValue("Password"))
             If _SQLObject.Password Is Nothing Then
                 If editable Then
                     regKeyAppRoot.SetValue("Password", String.Empty)

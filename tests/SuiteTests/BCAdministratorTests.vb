@@ -71,17 +71,20 @@ Module BCAdministratorTests
 
     ''' <summary>
     ''' Test refuses a wrong password with the server's error and saves nothing, saves a passing
-    ''' entry, and tells a headquarters database from a store one.
+    ''' entry, and tells a headquarters database from a store one; a new headquarters key shows the
+    ''' 30-second timeout.
     ''' </summary>
     Public Sub TestDatabaseTabTestsAndSaves()
         ForgetStoreConnections()
         Registry.LocalMachine.DeleteSubKeyTree(draleRex.BCRegKeyHQ, False)
         Dim hq, store As Boolean
         Dim invalidShown As Boolean
+        Dim timeout As String = Nothing
         Dim script As New UiScript
         script.OnForm(Of draleRex.BCAdministratorFrm)(
             Sub(f)
                 Ctl(Of RadioButton)(f, "rbHQ").Checked = True
+                timeout = Ctl(Of TextBox)(f, "txtTimeout").Text
                 Fill(f, "HQDB", "wrong")
                 Ctl(Of Button)(f, "btnTest").PerformClick()
             End Sub) _
@@ -109,6 +112,7 @@ Module BCAdministratorTests
             End Sub)
         RunAdministrator(script)
         Check(invalidShown, "lblInvalid shown after the failed test")
+        AreEqual("30", timeout, "timeout of a new headquarters key")
         Check(hq And Not store, "HQ told from store")
         AreEqual(TestDb.Password, TestDb.ReadValue(draleRex.BCRegKeyHQ, "Password"), "HQ password saved")
         AreEqual("STORE1", TestDb.ReadValue(draleRex.BCRegKeyRMS, "Database"), "store database saved")

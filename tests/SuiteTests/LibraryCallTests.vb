@@ -11,7 +11,7 @@ Module LibraryCallTests
     ''' <summary>
     ''' A hundreds group with nothing below it keeps its scale word, one million after other words is
     ''' plural and alone takes the capital, one peso is singular for that call only, English keeps the
-    ''' cents; a billion or more is refused and zero is "zero".
+    ''' cents; a billion or more, or a negative amount, is refused and zero is "zero".
     ''' </summary>
     Public Sub TestNumbersInWordsScalesAndCents()
         Dim words As New renleNo.NumbersToLettersClass("pesos")
@@ -19,6 +19,9 @@ Module LibraryCallTests
         AreEqual("trescientos millones quinientos mil  pesos  00/100 M.N.", words.GetSpanishWords(300500000, False), "300500000")
         AreEqual("veinte y un millones  pesos  00/100 M.N.", words.GetSpanishWords(21000000, False), "21000000")
         AreEqual("Error en Conversión a Letras", words.GetSpanishWords(1000000000.0, False), "a billion")
+        Dim negative = Threading.Tasks.Task.Run(Function() words.GetSpanishWords(-5, False))
+        Check(negative.Wait(5000), "a negative amount returns")
+        AreEqual("Error en Conversión a Letras", negative.Result, "a negative amount")
         AreEqual("un  peso   00/100 M.N.|cinco pesos  00/100 M.N.", words.GetSpanishWords(1, False) & "|" & words.GetSpanishWords(5, False), "one, then five on the same object")
         AreEqual("Un millón  pesos  00/100 M.N.", words.GetSpanishWords(1000000, True), "one million, capital")
         AreEqual("twelve and 75/100|50/100|zero", String.Join("|", words.GetEnglishWords(12.75), words.GetEnglishWords(0.5), words.GetEnglishWords(0)), "English")
@@ -133,13 +136,14 @@ Module LibraryCallTests
 
     ''' <summary>
     ''' At headquarters the fixed store number is used; with no connection the error is only logged
-    ''' and the details stay empty.
+    ''' and the details stay empty, and the new store key gets its blank values and 30-second timeout.
     ''' </summary>
     Public Sub TestStoreInfoAtHeadquartersAndWithoutDatabase()
         Connect("HQDB", draleRex.lorriLor.ProgramTypeEnum.Headquarters)
         Dim hq As New draleRex.StoreInfoClass
         AreEqual("9999999||", String.Join("|", hq.ID, hq.Name, hq.Email), "headquarters")
         Connect(Nothing)
+        AreEqual("|30", TestDb.ReadValue(draleRex.BCRegKeyRMS, "Server") & "|" & TestDb.ReadValue(draleRex.BCRegKeyRMS, "Timeout"), "defaults of a new key")
         AreEqual("ID: 0" & vbCrLf & "Name: " & vbCrLf & "Phone: " & vbCrLf & "Email: " & vbCrLf, New draleRex.StoreInfoClass().Info, "no connection")
     End Sub
 
