@@ -97,7 +97,8 @@ Partial Public Class CreateItemsFrm
    End Sub
 
    Private Sub CreateItemsFrm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-      GridLayoutSave()
+      ' A Load that closed early set up no layout, so the user's saved one is left as it is.
+      If GridDesignLayoutStream.Length > 0 Then GridLayoutSave()
    End Sub
 
    ' Create items
@@ -176,9 +177,9 @@ Partial Public Class CreateItemsFrm
       If FI.Exists Then
          Try
             Me.Cursor = Cursors.WaitCursor
-            Dim GridItemsLayoutStream As New IO.FileStream(FI.FullName, IO.FileMode.Open)
-            GridItems.LoadLayoutFile(GridItemsLayoutStream)
-            GridItemsLayoutStream.Close()
+            Using GridItemsLayoutStream As New IO.FileStream(FI.FullName, IO.FileMode.Open)
+               GridItems.LoadLayoutFile(GridItemsLayoutStream)
+            End Using
             ' The grid is bound to bcNiMain again after the layout file is loaded.
             GridItems.SetDataBinding(dsCreateItems, dsCreateItems.bcNiMain.ToString)
          Catch ex As Exception

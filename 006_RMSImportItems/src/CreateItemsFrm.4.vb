@@ -523,12 +523,13 @@ Partial Public Class CreateItemsFrm
         If MessageBox.Show(Strings.Msg_AskExitProgram, PName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
             Try
                 Cursor = Cursors.WaitCursor
-                ' Unsaved rows are written before closing. Any save error is ignored so that the
-                ' form still closes.
+                ' Unsaved rows are written before closing. A save error is reported, and the form
+                ' still closes.
                 If dsCreateItems.HasChanges() Then
                     daCreateItems.Update(dsCreateItems.bcNiMain)
                 End If
             Catch ex As Exception
+                HandleError(ex, System.Reflection.MethodBase.GetCurrentMethod.Name)
             Finally
                 Cursor = Cursors.Default
             End Try

@@ -321,9 +321,11 @@ Partial Public Class CreateItemsFrm
                     Else
                         If DB.IsHeadquarters Then
                             ShowTabStores(enumDirection.Forward)
-                        Else
+                        ElseIf My.Settings.DisplayTabFinish Then
                             SetSummary()
                             ShowTabFinish()
+                        Else
+                            GoToFinish()
                         End If
                     End If
 

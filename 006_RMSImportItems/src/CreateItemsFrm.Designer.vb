@@ -118,8 +118,7 @@ Partial Class CreateItemsFrm
         '
         'SQLCon
         '
-        Me.SQLCon.ConnectionString = "Data Source=devserver.example;Initial Catalog=HQPrueba2;Persist Security Info=True;User ID" & _
-            "=sa;Password=<password>"
+        Me.SQLCon.ConnectionString = "Data Source=devserver.example;Initial Catalog=HQPrueba2"
         Me.SQLCon.FireInfoMessageEventOnUserErrors = False
         '
         'daCreateItems

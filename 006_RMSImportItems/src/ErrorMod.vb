@@ -43,8 +43,12 @@ Friend Module ErrorMod
     Private Sub WriteToEventLog(ByVal Message As String, ByVal EventLogType As System.Diagnostics.EventLogEntryType)
 
         ' The application title is used as the event source; if that source is not registered,
-        ' Windows tries to create it.
-        System.Diagnostics.EventLog.WriteEntry(My.Application.Info.Title, Message, EventLogType)
+        ' Windows tries to create it. A log that cannot be written is skipped, so reporting an
+        ' error never throws.
+        Try
+            System.Diagnostics.EventLog.WriteEntry(My.Application.Info.Title, Message, EventLogType)
+        Catch
+        End Try
 
     End Sub
     Private Sub ProcessError(ByVal Message As String, ByVal MethodName As String, ByVal Type As HandleType)

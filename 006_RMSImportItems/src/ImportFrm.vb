@@ -230,9 +230,7 @@ Public Class ImportFrm
 
     Private Sub ReadFilePreview(ByVal FileName As String)
 
-        Dim xTextFieldParser As FileIO.TextFieldParser = My.Computer.FileSystem.OpenTextFieldParser(FileName)
-        xTextFieldParser.TextFieldType = FileIO.FieldType.Delimited
-        xTextFieldParser.Delimiters = New String() {Me.cbColumnDelimiter.SelectedValue.ToString}
+        Dim xTextFieldParser As FileIO.TextFieldParser = Nothing
 
         Dim xData As DataTable = New DataTable("Import")
 
@@ -242,6 +240,11 @@ Public Class ImportFrm
         xDataSet.Tables.Add(xData)
 
         Try
+
+            ' Opened inside the Try, so a file that is gone or locked is reported here.
+            xTextFieldParser = My.Computer.FileSystem.OpenTextFieldParser(FileName)
+            xTextFieldParser.TextFieldType = FileIO.FieldType.Delimited
+            xTextFieldParser.Delimiters = New String() {Me.cbColumnDelimiter.SelectedValue.ToString}
 
             For iI As Integer = 0 To MyColumns.Columns.GetLength(0) - 1
                 xData.Columns.Add("Field " & (iI + 1).ToString, Type.GetType("System.String"))
@@ -286,7 +289,7 @@ Public Class ImportFrm
 
         Finally
 
-            xTextFieldParser.Close()
+            If xTextFieldParser IsNot Nothing Then xTextFieldParser.Close()
             xTextFieldParser = Nothing
 
         End Try
@@ -301,10 +304,12 @@ Public Class ImportFrm
             If GridItems.RootTable.Columns.Count = 0 Then Exit Sub
 
             For iI As Integer = 0 To GridItems.RootTable.Columns.Count - 1
-                ' Unmapped columns keep their "Field n" caption. Mapped ones show the database
+                ' Unmapped columns show their "Field n" caption. Mapped ones show the database
                 ' field name.
                 If Not (CNull(Me.GridMapping.GetRow(iI).Cells("FieldName").Value) = String.Empty) Then
                     GridItems.RootTable.Columns.Item(iI).Caption = CNull(Me.GridMapping.GetRow(iI).Cells("FieldName").Value)
+                Else
+                    GridItems.RootTable.Columns.Item(iI).Caption = "Field " & (iI + 1).ToString
                 End If
             Next
 
@@ -397,13 +402,16 @@ Public Class ImportFrm
 
         Dim xRetVal As Boolean = False
 
-        Dim xTextFieldParser As FileIO.TextFieldParser = My.Computer.FileSystem.OpenTextFieldParser(FileName)
-        xTextFieldParser.TextFieldType = FileIO.FieldType.Delimited
-        xTextFieldParser.Delimiters = New String() {Me.cbColumnDelimiter.SelectedValue.ToString}
+        Dim xTextFieldParser As FileIO.TextFieldParser = Nothing
 
         Dim xData As New DataTable("Import")
 
         Try
+
+            ' Opened inside the Try, so a file that is gone or locked is reported here.
+            xTextFieldParser = My.Computer.FileSystem.OpenTextFieldParser(FileName)
+            xTextFieldParser.TextFieldType = FileIO.FieldType.Delimited
+            xTextFieldParser.Delimiters = New String() {Me.cbColumnDelimiter.SelectedValue.ToString}
 
             For iI As Integer = 0 To MyColumns.Columns.GetLength(0) - 1
                 xData.Columns.Add("Field " & (iI + 1).ToString, Type.GetType("System.String"))
@@ -490,7 +498,7 @@ Public Class ImportFrm
 
         Finally
 
-            xTextFieldParser.Close()
+            If xTextFieldParser IsNot Nothing Then xTextFieldParser.Close()
             xTextFieldParser = Nothing
 
             ' Runs on every path, so the parser and DB are closed even after a failed validation
@@ -527,7 +535,7 @@ Public Class ImportFrm
                 Exit Sub
             End If
 
-            If Not xDataSet.Tables.Contains("General") And Not xDataSet.Tables.Contains("MappingField") Then
+            If Not xDataSet.Tables.Contains("General") Or Not xDataSet.Tables.Contains("MappingField") Then
                 MessageBox.Show("Invalid file (Format) !", PName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
@@ -872,9 +880,8 @@ Public Class ImportFrm
 
                     Dim xExtensionFile As String = Path.GetExtension(.FileName).ToString
 
-                    ' The comparison is case-sensitive, so ".TXT" gets the comma delimiter like a
-                    ' .csv file.
-                    If xExtensionFile = ".txt" Then
+                    ' The comparison ignores case, so ".TXT" is tab-delimited like ".txt".
+                    If xExtensionFile.ToLower = ".txt" Then
                         Me.cbColumnDelimiter.SelectedValue = MyDelimiter.Tab
                     Else
                         Me.cbColumnDelimiter.SelectedValue = MyDelimiter.Comma

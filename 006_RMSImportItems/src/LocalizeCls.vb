@@ -11,7 +11,7 @@ Public Class LocalizeCls
 
     Private Function Localize(ByVal value As System.Enum) As String
         ' Default to value
-        Dim localization As String = String.Empty
+        Dim localization As String = Nothing
         ' The key is the enum type name and member, for example "ColumnTypeEnum_TypeDate".
         Dim key As String = String.Format("{0}_{1}", value.GetType.Name, value.ToString())
         Try

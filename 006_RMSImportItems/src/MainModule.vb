@@ -224,9 +224,9 @@ Public Module MainModule
         ' Start exporting.
         Try
             ' FileMode.Create overwrites an existing file at that path.
-            Dim myStream As New System.IO.FileStream(_OutputFile, System.IO.FileMode.Create)
-            GridExExporter.Export(myStream)
-            myStream.Close()
+            Using myStream As New System.IO.FileStream(_OutputFile, System.IO.FileMode.Create)
+                GridExExporter.Export(myStream)
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try

@@ -316,6 +316,8 @@ Public Class NewItemFrm
             dsItem.Tables("bcNiMain").Rows.Add(TheRow)
         Catch ex As Exception
             MessageBox.Show(ex.Message, PName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ' The fields keep the entry that was not added.
+            Exit Sub
         End Try
 
 

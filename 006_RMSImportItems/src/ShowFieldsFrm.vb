@@ -397,6 +397,7 @@ Public Class ShowFieldsFrm
                 field = CType(e.Data.GetData(GetType(GridEXColumn)), GridEXColumn)
                 ' For a column coming from the available list this Remove finds nothing, so the
                 ' same code handles both reordering and adding.
+                If mVisibleFields Is Nothing Then mVisibleFields = New ArrayList
                 mVisibleFields.Remove(field)
                 If indexOfItemUnderMouseToDrop <> -1 Then
                     mVisibleFields.Insert(indexOfItemUnderMouseToDrop, field)
@@ -475,11 +476,12 @@ Public Class ShowFieldsFrm
             e.Effect = DragDropEffects.None
         Else
             ' A column whose AllowRemove is False is refused here, so it can never be dragged back
-            ' to the available list.
+            ' to the available list; so is one that is not visible, such as an available column
+            ' dropped back where it came from.
             Dim col As GridEXColumn = CType(e.Data.GetData(GetType(GridEXColumn)), GridEXColumn)
 
             ' if not allowed to show in the fieldchooser (i.e. - allowremove is false) then no drop
-            If col.AllowRemove = InheritableBoolean.False Then
+            If col.AllowRemove = InheritableBoolean.False OrElse mVisibleFields Is Nothing OrElse Not mVisibleFields.Contains(col) Then
                 e.Effect = DragDropEffects.None
             Else
                 e.Effect = DragDropEffects.Move

@@ -156,10 +156,13 @@ Module ImportItemsTests
     ''' <summary>
     ''' The program starts as its users start it (the application framework's Main): the splash
     ''' shows the version, the form connects, and the licence check refuses with the native licence
-    ''' library absent, so the form closes.
+    ''' library absent, so the form closes, leaving the user's saved grid layout as it was.
     ''' </summary>
     Public Sub TestStartClosesAtLicenceCheck()
         TestDb.SaveConnection(draleRex.BCRegKey & Title & "\", "STORE1")
+        Const savedLayout As String = "<GridEXLayout><RootTable><Column key=""Cost"" visible=""false"" /></RootTable></GridEXLayout>"
+        Directory.CreateDirectory(Path.GetDirectoryName(LayoutFile))
+        File.WriteAllText(LayoutFile, savedLayout)
         Dim splash As String = Nothing
         Dim script As New UiScript
         script.Do_("splash", Function(f)
@@ -174,6 +177,8 @@ Module ImportItemsTests
         AreEqual("Version " & Host.GetName().Version.ToString(), splash, "splash")
         Check(Application.OpenForms.OfType(Of CreateItemsFrm).All(Function(f) Not f.Visible), "the form closed")
         AreEqual(Title, draleRex.PName, "connected under the program's title")
+        AreEqual(savedLayout, File.ReadAllText(LayoutFile), "saved layout kept")
+        File.Delete(LayoutFile)
     End Sub
 
     ''' <summary>
@@ -575,6 +580,52 @@ Module ImportItemsTests
         AreEqual("True,False,False,False", reset, "designer layout back, saved layout gone")
     End Sub
 
+    ''' <summary>Drops a column on a list as Windows Forms does: DragOver, then DragDrop only if the list took it.</summary>
+    Private Sub Drop(ByVal target As Control, ByVal column As GridEXColumn)
+        Dim e As New DragEventArgs(New DataObject(column), 0, 0, 0, DragDropEffects.Move, DragDropEffects.None)
+        GetType(Control).GetMethod("OnDragOver", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {e})
+        If e.Effect <> DragDropEffects.None Then GetType(Control).GetMethod("OnDragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {e})
+    End Sub
+
+    ''' <summary>
+    ''' In the column chooser, an available column dropped back on the available list changes
+    ''' neither list; with every column hidden, one dropped on the empty visible list is shown.
+    ''' </summary>
+    Public Sub TestColumnChooserDrops()
+        Const db As String = "NICOLUMNS"
+        PrepareDb(db)
+        SetOptions()
+        Dim items As GridEX = Nothing, before As String = Nothing, after As String = Nothing, shown As String = Nothing
+        Dim lists As Func(Of Form, String) = Function(f) String.Join(",", UiScript.Ctl(Of ListBox)(f, "lbVisible").Items.Cast(Of String)()) & "|" &
+                                                          String.Join(",", UiScript.Ctl(Of ListBox)(f, "lbAvail").Items.Cast(Of String)())
+        Dim script As New UiScript
+        script.OnForm(Of CreateItemsFrm)(Sub(f)
+                                             items = Grid(f, "GridItems")
+                                             CType(Member(f, "miHideUnhide"), ToolStripMenuItem).PerformClick()
+                                         End Sub) _
+            .OnForm(Of ShowFieldsFrm)(Sub(f)
+                                          Dim visible As ListBox = UiScript.Ctl(Of ListBox)(f, "lbVisible")
+                                          visible.SelectedIndex = visible.Items.IndexOf("Cost")
+                                          before = lists(f)
+                                          Drop(UiScript.Ctl(Of ListBox)(f, "lbAvail"), items.RootTable.Columns("Weight"))
+                                          after = lists(f)
+                                          For n As Integer = visible.Items.Count To 1 Step -1
+                                              visible.SelectedIndex = 0
+                                              Click(f, "btnRemove")
+                                          Next
+                                          Click(f, "btnOk")
+                                      End Sub) _
+            .OnForm(Of CreateItemsFrm)(Sub(f) CType(Member(f, "miHideUnhide"), ToolStripMenuItem).PerformClick()) _
+            .OnForm(Of ShowFieldsFrm)(Sub(f)
+                                          Drop(UiScript.Ctl(Of ListBox)(f, "lbVisible"), items.RootTable.Columns("Cost"))
+                                          shown = String.Join(",", UiScript.Ctl(Of ListBox)(f, "lbVisible").Items.Cast(Of String)())
+                                          Click(f, "btnCancel")
+                                      End Sub)
+        RunWizard(db, ThenExit(script))
+        AreEqual(before, after, "both lists after the drop on the available list")
+        AreEqual("Cost", shown, "the column dropped on the empty visible list")
+    End Sub
+
     ''' <summary>The grid exports to an Excel XML spreadsheet chosen in a save dialog.</summary>
     Public Sub TestExportToExcel()
         Const db As String = "NIEXPORT"
@@ -641,13 +692,21 @@ Module ImportItemsTests
         AreEqual("0", status, "a zero price allowed at once")
     End Sub
 
-    ''' <summary>Errors in the form's steps are reported through ErrorMod with the step's name.</summary>
+    ''' <summary>
+    ''' Errors in the form's steps are reported through ErrorMod with the step's name, and the form
+    ''' goes on when the event log cannot be written.
+    ''' </summary>
     Public Sub TestErrorsReported()
         SetOptions()
         Dim script As New UiScript
         script.Answer("(Method: ValidateItems)", DialogResult.OK) _
             .Answer("(Method: RefreshGrid)", DialogResult.OK)
-        RunWizard("NIERRORS", ThenExit(script))
+        Environment.SetEnvironmentVariable("MONO_EVENTLOG_TYPE", "local:/dev/null/eventlog")
+        Try
+            RunWizard("NIERRORS", ThenExit(script))
+        Finally
+            Environment.SetEnvironmentVariable("MONO_EVENTLOG_TYPE", Nothing)
+        End Try
         Check(script.Messages.Any(Function(m) m.Contains("bcNiValidate")), "the server's error: " & String.Join(" / ", script.Messages))
     End Sub
 End Module
