@@ -79,7 +79,7 @@ Public Class NumbersToLettersClass
 
     End Function
 
-    Public Function GetSpanishWords(ByVal Numero As Double, ByVal Valor2 As Boolean) As String
+    Public Function GetSpanishWords(ByVal Numero As Double, ByVal Capitalize As Boolean) As String
 
         Dim Decimales As Double
         ' The cents are split off before truncating; every group below then works on a whole
@@ -296,8 +296,8 @@ Public Class NumbersToLettersClass
 
         End If
 
-        ' Valor2 capitalizes only the first character; empty text is skipped.
-        If Valor2 AndAlso Len(GetSpanishWords) > 0 Then
+        ' Capitalize capitalizes only the first character; empty text is skipped.
+        If Capitalize AndAlso Len(GetSpanishWords) > 0 Then
             GetSpanishWords = UCase(Left(GetSpanishWords, 1)) + Right(GetSpanishWords, Len(GetSpanishWords) - 1)
         End If
 
@@ -307,7 +307,6 @@ Public Class NumbersToLettersClass
 
         Dim DollarFraction As Double
         Dim TheNumber As String
-        Dim Result As String = ""
 
         ' Zero returns "zero" with no " exactly" suffix.
         If N = 0 Then Return "zero"

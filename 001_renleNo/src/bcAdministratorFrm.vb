@@ -217,15 +217,13 @@ Public Class BCAdministratorFrm
     Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
         Dim PrimaryConnection As Boolean
         Dim OfflineConnection As Boolean
-        Dim UsingBackupConn As Boolean
         If rbStore.Checked Then
             If TabControl1.SelectedIndex = TabControl1.TabPages.IndexOfKey(tpSQLObjects.Name) Then
                 PrimaryConnection = False
                 OfflineConnection = False
                 Call SetRegistryKeyApp(True)
                 PrimaryConnection = TestConnection(False)
-                UsingBackupConn = IsUsingBackupConnection()
-                If UsingBackupConn Then
+                If IsUsingBackupConnection() Then
                     Call SetRegistryKeyApp(False)
                     OfflineConnection = TestConnectionOffline(False)
                 End If
@@ -641,8 +639,8 @@ Public Class BCAdministratorFrm
             GetFileCount(d, SearchPattern)
         Next
 
-        For i = 0 To CInt(SearchPattern.Length) - 1
-            f = Directory.GetFiles(FileRoot, CStr(SearchPattern(i)))
+        For i = 0 To SearchPattern.Length - 1
+            f = Directory.GetFiles(FileRoot, SearchPattern(i))
             For Each d In f
                 FileLog &= String.Format("- {0} {1}   {2}{3}", Date.Now.ToShortDateString, Date.Now.ToShortTimeString, d, vbCrLf)
                 FilePaths.Add(d)
@@ -708,7 +706,7 @@ Public Class BCAdministratorFrm
     ''' </summary>
     Private Function ExecuteFiles() As Boolean
         Dim fO As String
-        Dim retVal As Integer = 0
+        Dim fileNumber As Integer = 0
         Dim successCount As Integer = 0
         Dim result As Boolean = False
         Dim RetMsg As String = String.Empty
@@ -724,10 +722,10 @@ Public Class BCAdministratorFrm
                     FileLog &= My.Resources.Strings.Msg_Admin_Sql_UsingBackupConn & vbCrLf
                 End If
                 For Each fO In FilePaths
-                    retVal += 1
+                    fileNumber += 1
                     ' The resource format takes date, time, file name and newline as {0} to {3}.
                     FileLog &= String.Format(My.Resources.Strings.Msg_Admin_Sql_XFileBeingProcess, Date.Now.ToShortDateString, Date.Now.ToShortTimeString, Path.GetFileName(fO), vbCrLf)
-                    lblStatus.Text = String.Format(My.Resources.Strings.Msg_Admin_Sql_ProcessingFileX, retVal.ToString)
+                    lblStatus.Text = String.Format(My.Resources.Strings.Msg_Admin_Sql_ProcessingFileX, fileNumber.ToString)
                     lblStatus.Refresh()
                     Me.Refresh()
                     result = RunScript(fO, RetMsg, True)
@@ -738,7 +736,7 @@ Public Class BCAdministratorFrm
                         FileLog &= String.Format("- {0} {1}   {2}{3}", Date.Now.ToShortDateString, Date.Now.ToShortTimeString, RetMsg, vbCrLf)
                     End If
                     ' After the third of 8 files, the bar is at 3 with Maximum 8.
-                    ProgBar(retVal, fileCount)
+                    ProgBar(fileNumber, fileCount)
                     ProgressBar1.Refresh()
                     Me.Refresh()
                 Next
@@ -783,7 +781,7 @@ Public Class BCAdministratorFrm
     ''' </summary>
     Private Sub ExecuteScripts()
         Dim strPath As String
-        Dim nErr As Boolean
+        Dim succeeded As Boolean
         Dim Msg As String
         Try
             strPath = String.Empty
@@ -826,7 +824,7 @@ Public Class BCAdministratorFrm
                 Exit Try
             End If
 
-            nErr = True
+            succeeded = True
             Msg = String.Empty
 
             ' Execute only single script file
@@ -840,9 +838,9 @@ Public Class BCAdministratorFrm
                 lblStatus.Text = String.Format(My.Resources.Strings.Msg_Admin_Sql_ProcessingFileX, "1")
                 lblStatus.Refresh()
                 Me.Refresh()
-                nErr = RunScript(strPath, Msg, False)
+                succeeded = RunScript(strPath, Msg, False)
 
-                If nErr Then
+                If succeeded Then
                     FileLog &= String.Format(My.Resources.Strings.Msg_Admin_Sql_XFileExecuteSuccess, Date.Now.ToShortDateString, Date.Now.ToShortTimeString, Path.GetFileName(strPath), vbCrLf)
                     lblStatus.Text = My.Resources.Strings.Msg_Admin_Sql_StatusScriptExecuteSucess
                 Else

@@ -309,7 +309,7 @@ Public Module lorriLor
       If _SQLObject.Timeout = 0 Then
         If Editable Then
           RegEdit.SetValue("Timeout", CStr(30))
-          _SQLObject.Timeout = CInt(30)
+          _SQLObject.Timeout = 30
         End If
       End If
       ' Only the first blank field is reported, checked in the order Server, Database, Username. A
@@ -386,7 +386,7 @@ Public Module lorriLor
       If _DBSO.Timeout = 0 Then
         If Editable Then
           RegEdit.SetValue("Timeout", CStr(30))
-          _DBSO.Timeout = CInt(30)
+          _DBSO.Timeout = 30
         End If
       End If
       If _DBSO.Server = String.Empty Then
@@ -450,11 +450,11 @@ Public Module lorriLor
   ''' Returns 0 when the register key or its Number value is absent.
   ''' </summary>
   Function MyRegisterNumber() As Integer
-    MyRegisterNumber = CInt(0)
+    MyRegisterNumber = 0
     Try
       Dim key As RegistryKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Retail Management System\Store Operations\POSUser\Register", False)
       If Not key Is Nothing Then
-        MyRegisterNumber = CInt(ValInt(key.GetValue("Number")))
+        MyRegisterNumber = ValInt(key.GetValue("Number"))
         key.Close()
       End If
     Catch ex As Exception
