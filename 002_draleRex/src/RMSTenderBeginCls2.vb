@@ -29,15 +29,15 @@ Public Class RMSTenderBeginCls2
     ''' </summary>
     Private Function RefreshDisplayMinimumCountFor(ByVal dllName As String) As Integer
 
-        Dim minimumCount As Integer = (From hook In RMSHooksInfo.RMSHooks
+        Dim sequenceNumber As Integer = (From hook In RMSHooksInfo.RMSHooks
                                        Where _
-                                       hook.HookType = (2).ToString() And _
+                                       hook.HookType = CInt(HookTypeCls.HookValue.TenderBegin).ToString() And _
                                        hook.DllName.ToLower() = dllName.ToLower() _
                                        Select hook.HookTypeSeqNum).FirstOrDefault()
 
         ' Without a positive sequence number for this dll, the wait is 2 calls.
-        If minimumCount > 0 Then
-            Return (RMSHooksInfo.TenderBeginCount + 2) - minimumCount
+        If sequenceNumber > 0 Then
+            Return (RMSHooksInfo.TenderBeginCount + 2) - sequenceNumber
         Else
             Return 2
         End If

@@ -11,9 +11,9 @@ Public NotInheritable Class bcTrace
     ''' take ownership. Container and object inheritance pass the rule on to the log file created
     ''' later.
     ''' </summary>
-    Private Shared Sub SetPermission(ByVal filePath As String)
+    Private Shared Sub SetPermission(ByVal folderPath As String)
         ' Get a DirectorySecurity object that represents the current security settings.
-        Dim dSecurity As DirectorySecurity = Directory.GetAccessControl(filePath, AccessControlSections.Access)
+        Dim dSecurity As DirectorySecurity = Directory.GetAccessControl(folderPath, AccessControlSections.Access)
         ' Add the FileSystemAccessRule to the security settings for Users
         Dim sSid As SecurityIdentifier = New SecurityIdentifier(WellKnownSidType.BuiltinUsersSid, Nothing)
         Dim accRule As FileSystemAccessRule = New FileSystemAccessRule(sSid, FileSystemRights.ReadData Or
@@ -32,7 +32,7 @@ Public NotInheritable Class bcTrace
                                                                              PropagationFlags.None, AccessControlType.Allow)
         dSecurity.AddAccessRule(accRule)
         ' Set the new access settings.
-        Directory.SetAccessControl(filePath, dSecurity)
+        Directory.SetAccessControl(folderPath, dSecurity)
     End Sub
 
     Private Shared Sub CreateDirectory()

@@ -323,8 +323,7 @@ Public Module evvaRoModule
     ''' UCase makes matching case-insensitive.
     ''' </summary>
     Public Sub GetDateRange(ByVal DateR As String, ByRef FDate As Date, ByRef TDate As Date)
-        Dim TempVar As String = UCase(DateR)
-        Select Case TempVar
+        Select Case UCase(DateR)
             Case "THIS WEEK"
                 ' Weeks start on Sunday because DayOfWeek counts Sunday as 0. On a Wednesday (3)
                 ' the range runs from the Sunday three days back to the Saturday after it.
@@ -475,7 +474,7 @@ Public Module evvaRoModule
                 .Width = -1
                 .Width = .Width + 10
                 Using g As Drawing.Graphics = objListView.CreateGraphics()
-                    If .Width < CSng(g.MeasureString(.Text, objListView.Font).Width) + 10 Then
+                    If .Width < g.MeasureString(.Text, objListView.Font).Width + 10 Then
                         .Width = -2
                     End If
                 End Using

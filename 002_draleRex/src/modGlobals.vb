@@ -300,8 +300,6 @@ Public Module lorriLor
                 sKey = BCRegKey + PName + "\"
         End Select
 
-        Const ConnectionFormatError As String = "The connection parameters are not set."
-        Dim ReturnValue As String = String.Empty
         Dim regKeyAppRoot As Microsoft.Win32.RegistryKey = Nothing
 
         Try
@@ -381,11 +379,9 @@ Public Module lorriLor
             If Not regKeyAppRoot Is Nothing Then regKeyAppRoot.Close()
         End Try
 
-        Return ReturnValue
+        Return String.Empty
     End Function
     Public Function GetConnectionInformation(ByVal ProgramKey As String) As String
-        Const ConnectionFormatError As String = "The connection parameters are not set."
-        Dim ReturnValue As String = String.Empty
         Dim regKeyAppRoot As Microsoft.Win32.RegistryKey = Nothing
         Dim _SQLObject As New SQLParameters
 
@@ -470,7 +466,7 @@ Public Module lorriLor
             DB.SQLObject = _SQLObject
         End Try
 
-        Return ReturnValue
+        Return String.Empty
     End Function
 #End Region
 
