@@ -6,8 +6,7 @@ Module bcAdministratorMain
     Private Function GetCommandLineArgs() As String()
         Dim Separator As String = "/"
         Dim Args As String = Command()
-        Dim stringArgs() As String = Args.Split(Separator.ToCharArray())
-        Return stringArgs
+        Return Args.Split(Separator.ToCharArray())
     End Function
 #End Region
     <STAThread()> _
