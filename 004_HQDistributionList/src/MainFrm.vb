@@ -6,16 +6,6 @@ Imports System.Data.SqlClient
 Imports System.Text
 
 Public Class MainFrm
-#Region "Clsses"
-    ''' <summary>
-    ''' Holds one bcIDL_StoreOrder row, keyed elsewhere by its ColumnOrder.
-    ''' </summary>
-    Private Class StoreOrderClass
-        Public Property StoreID As Integer
-        Public Property TypeID As Integer
-    End Class
-#End Region
-
 #Region "My Procedures"
     Private Sub ClearGrid()
         ' Rows are keyed by machine name, so only this workstation's list is removed and other
@@ -72,12 +62,10 @@ Public Class MainFrm
         Try
             DB.Open()
             da.Fill(dt)
-            Dim so As StoreOrderClass = Nothing
             For Each row As DataRow In dt.Rows
-                so = New StoreOrderClass() With {.StoreID = CInt(row("StoreID")), .TypeID = CInt(row("TypeID"))}
                 ' A repeated ColumnOrder value makes Add throw, which stops any further captions
                 ' from being set.
-                orderDictionary.Add(CInt(row("ColumnOrder")), so)
+                orderDictionary.Add(CInt(row("ColumnOrder")), New StoreOrderClass() With {.StoreID = CInt(row("StoreID")), .TypeID = CInt(row("TypeID"))})
             Next
             For counter As Integer = 0 To orderDictionary.Count - 1
                 Select Case orderDictionary.Keys(counter)
@@ -115,7 +103,6 @@ Public Class MainFrm
 
 #Region "New"
     Private Sub bWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bWorker.DoWork
-        Dim cancelled As Boolean = False
         Dim fileReader As StreamReader = Nothing
         Dim linesRead() As String = Nothing
         Dim lineParts() As String = Nothing
@@ -139,7 +126,6 @@ Public Class MainFrm
                 sb.AppendLine("<FileItems>")
                 For Each line As String In linesRead
                     If bWorker.CancellationPending Then
-                        cancelled = False
                         Exit Try
                     End If
                     lineCounter += 1
@@ -193,10 +179,9 @@ Public Class MainFrm
             If dt.Rows.Count = 0 Then
                 MessageBox.Show("Todo bien")
             Else
-                Dim fecha As Date = Today()
                 ' The name carries only the date and the writer does not append, so a later run on
                 ' the same day replaces that day's file.
-                Dim missingFile As String = My.Computer.FileSystem.SpecialDirectories.Desktop & "\ItemsNotFound-" & fecha.ToString("MM-dd-yyyy") & ".txt"
+                Dim missingFile As String = My.Computer.FileSystem.SpecialDirectories.Desktop & "\ItemsNotFound-" & Today.ToString("MM-dd-yyyy") & ".txt"
                 MessageBox.Show(dt.Rows.Count.ToString & " items not found on the distribution list.", My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Dim sw As New StreamWriter(missingFile, False)
                 For record As Integer = 0 To dt.Rows.Count - 1
@@ -205,7 +190,6 @@ Public Class MainFrm
                 sw.Close()
 
             End If
-            cancelled = True
         Catch ex As Exception
             MessageBox.Show(ex.Message, renleNo.lorriLor.PName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Try
@@ -245,8 +229,7 @@ Public Class MainFrm
     ''' If login is cancelled, the form closes before any database work is done.
     ''' </summary>
     Private Sub MainFrm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim res As Boolean = Init()
-        If Not res Then Me.Close() : Exit Sub
+        If Not Init() Then Me.Close() : Exit Sub
         ' Avoid the "Cross-thread operation not valid" error.
         Control.CheckForIllegalCrossThreadCalls = False
 
@@ -296,14 +279,10 @@ Public Class MainFrm
     Private Sub btnPost_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPost.Click
 
         Dim EffectiveDateForm As New EffectiveDateFrm()
-        Dim postRes As DialogResult
-        Dim res As Boolean = True
-        postRes = EffectiveDateForm.ShowDialog(Me)
 
         ' Nothing is posted unless an effective date was confirmed.
-        If postRes = Windows.Forms.DialogResult.OK Then
-            res = PostWorksheet(EffectiveDateForm.EffectiveDate)
-            If Not res Then
+        If EffectiveDateForm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+            If Not PostWorksheet(EffectiveDateForm.EffectiveDate) Then
                 MessageBox.Show("The worksheets could not be posted succesfully.", My.Application.Info.Title, _
                     MessageBoxButtons.OK, MessageBoxIcon.Error)
                 EffectiveDateForm.Dispose()
@@ -322,7 +301,6 @@ Public Class MainFrm
     ''' </summary>
     Private Function PostWorksheet(ByVal EffectiveDate As Date) As Boolean
         Dim cmd As New SqlCommand("bcIDL_ExecuteCreateWorksheet", DB.SQLConnection)
-        Dim counter As Integer = 0
         Dim res As Boolean = False
         Try
             DB.Open()

@@ -1,3 +1,6 @@
+''' <summary>
+''' Holds one bcIDL_StoreOrder row, keyed elsewhere by its ColumnOrder.
+''' </summary>
 Public Class StoreOrderClass
     Public Property StoreID As Integer
     Public Property TypeID As Integer
