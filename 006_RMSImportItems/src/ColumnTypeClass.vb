@@ -46,7 +46,7 @@ Public Class ColumnTypeClass
             ' Stays Nothing only if Type holds a value outside ColumnTypeEnum. Every entry built
             ' by the constructor has a listed type.
             ColumnData = Nothing
-            Select Case CType(Columns(Index).Type, ColumnTypeEnum)
+            Select Case Columns(Index).Type
 
                 Case ColumnTypeEnum.TypeString
                     ColumnData = CNull(Data)

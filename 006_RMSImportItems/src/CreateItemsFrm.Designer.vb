@@ -56,7 +56,7 @@ Partial Class CreateItemsFrm
         Me.lblNavPO = New System.Windows.Forms.Label
         Me.cbWarehouse = New Janus.Windows.EditControls.UIComboBox
         Me.lblWarehouse = New System.Windows.Forms.Label
-        Me.lblPOQuanties = New System.Windows.Forms.Label
+        Me.lblPOQuantities = New System.Windows.Forms.Label
         Me.GridPO = New Janus.Windows.GridEX.GridEX
         Me.txtPOPlanner = New Janus.Windows.GridEX.EditControls.EditBox
         Me.tpFinish = New Janus.Windows.UI.Tab.UITabPage
@@ -505,7 +505,7 @@ Partial Class CreateItemsFrm
         Me.tpPOPlanner.Controls.Add(Me.lblNavPO)
         Me.tpPOPlanner.Controls.Add(Me.cbWarehouse)
         Me.tpPOPlanner.Controls.Add(Me.lblWarehouse)
-        Me.tpPOPlanner.Controls.Add(Me.lblPOQuanties)
+        Me.tpPOPlanner.Controls.Add(Me.lblPOQuantities)
         Me.tpPOPlanner.Controls.Add(Me.GridPO)
         Me.tpPOPlanner.Controls.Add(Me.txtPOPlanner)
         Me.tpPOPlanner.Key = "POPlanner"
@@ -553,15 +553,15 @@ Partial Class CreateItemsFrm
         Me.lblWarehouse.TabIndex = 1
         Me.lblWarehouse.Text = "Select the Warehouse :"
         '
-        'lblPOQuanties
+        'lblPOQuantities
         '
-        Me.lblPOQuanties.AutoSize = True
-        Me.lblPOQuanties.BackColor = System.Drawing.Color.Transparent
-        Me.lblPOQuanties.Location = New System.Drawing.Point(17, 113)
-        Me.lblPOQuanties.Name = "lblPOQuanties"
-        Me.lblPOQuanties.Size = New System.Drawing.Size(215, 14)
-        Me.lblPOQuanties.TabIndex = 3
-        Me.lblPOQuanties.Text = "Enter the quantites for the PO Planner"
+        Me.lblPOQuantities.AutoSize = True
+        Me.lblPOQuantities.BackColor = System.Drawing.Color.Transparent
+        Me.lblPOQuantities.Location = New System.Drawing.Point(17, 113)
+        Me.lblPOQuantities.Name = "lblPOQuantities"
+        Me.lblPOQuantities.Size = New System.Drawing.Size(215, 14)
+        Me.lblPOQuantities.TabIndex = 3
+        Me.lblPOQuantities.Text = "Enter the quantites for the PO Planner"
         '
         'GridPO
         '

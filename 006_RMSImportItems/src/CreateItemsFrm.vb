@@ -59,7 +59,7 @@ Partial Public Class CreateItemsFrm
     Friend WithEvents SqlCommand1 As System.Data.SqlClient.SqlCommand
     Friend WithEvents GridLog As Janus.Windows.GridEX.GridEX
     Friend WithEvents tpPOPlanner As Janus.Windows.UI.Tab.UITabPage
-    Friend WithEvents lblPOQuanties As System.Windows.Forms.Label
+    Friend WithEvents lblPOQuantities As System.Windows.Forms.Label
     Friend WithEvents GridPO As Janus.Windows.GridEX.GridEX
     Friend WithEvents txtPOPlanner As Janus.Windows.GridEX.EditControls.EditBox
     Friend WithEvents cbWarehouse As Janus.Windows.EditControls.UIComboBox

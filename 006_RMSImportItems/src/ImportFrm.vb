@@ -424,11 +424,8 @@ Public Class ImportFrm
 
             ' Loop through lines, adding each as a row
             Dim xValues As String()
-            Dim xIndex As Integer = 0
 
             While Not xTextFieldParser.EndOfData
-
-                xIndex = xIndex + 1
 
                 xValues = xTextFieldParser.ReadFields()
                 xData.Rows.Add(xValues)
@@ -440,9 +437,7 @@ Public Class ImportFrm
             End If
 
             ' Validate fields lenghts
-            Dim xValidationOK As Boolean = Me.ValidationOK(xData)
-
-            If xValidationOK Then
+            If Me.ValidationOK(xData) Then
 
                 Dim xMappingName As String = String.Empty
                 Dim xMappingKey As String = String.Empty
@@ -558,8 +553,8 @@ Public Class ImportFrm
             End Try
 
             Dim xRow As DataRow
-            Dim xBoolFind As Boolean
-            Dim xBoolFindY As Boolean
+            Dim xBoolFindMapping As Boolean
+            Dim xBoolFindDatabase As Boolean
 
             ' Table and column names must match those SaveSettings writes: "General" with
             ' TruncateField and SkipFirstLine, and "MappingField" with Number and Key.
@@ -573,10 +568,10 @@ Public Class ImportFrm
                     ' Find moves the current row of each grid to its match. The assignments below
                     ' read and write GetRow, the current row, so both finds must succeed first.
                     ' Layouts match by field number text, so a saved layout is positional.
-                    xBoolFind = Me.GridMapping.Find(Me.GridMapping.RootTable.Columns("FieldNo"), Janus.Windows.GridEX.ConditionOperator.Equal, xFieldNo.ToString, -1, 1)
-                    xBoolFindY = Me.GridDatabase.Find(Me.GridDatabase.RootTable.Columns("FieldKey"), Janus.Windows.GridEX.ConditionOperator.Equal, xFieldKey, -1, 1)
+                    xBoolFindMapping = Me.GridMapping.Find(Me.GridMapping.RootTable.Columns("FieldNo"), Janus.Windows.GridEX.ConditionOperator.Equal, xFieldNo, -1, 1)
+                    xBoolFindDatabase = Me.GridDatabase.Find(Me.GridDatabase.RootTable.Columns("FieldKey"), Janus.Windows.GridEX.ConditionOperator.Equal, xFieldKey, -1, 1)
 
-                    If xBoolFind And xBoolFindY Then
+                    If xBoolFindMapping And xBoolFindDatabase Then
                         Me.GridMapping.GetRow.Cells("FieldName").Value = Me.GridDatabase.GetRow.Cells("FieldName").Value
                         Me.GridMapping.GetRow.Cells("FieldKey").Value = Me.GridDatabase.GetRow.Cells("FieldKey").Value
                     End If
@@ -784,7 +779,7 @@ Public Class ImportFrm
 
     End Sub
 
-    Private Sub tabItemWizard_ChangingSelectedTab(ByVal sender As Object, ByVal e As Janus.Windows.UI.Tab.TabCancelEventArgs) Handles tabImport.ChangingSelectedTab
+    Private Sub tabImport_ChangingSelectedTab(ByVal sender As Object, ByVal e As Janus.Windows.UI.Tab.TabCancelEventArgs) Handles tabImport.ChangingSelectedTab
         ' Only selection changes made by code go through, because code sets ChangingTab to True
         ' around them. Clicks on tabs are cancelled, so the wizard moves only by Back and Next.
         e.Cancel = Not Me.ChangingTab
@@ -878,7 +873,7 @@ Public Class ImportFrm
                 .Filter = "Text files (*.txt)|*.txt|CSV files (*.csv)|*.csv"
                 If (.ShowDialog() = DialogResult.OK) Then
 
-                    Dim xExtensionFile As String = Path.GetExtension(.FileName).ToString
+                    Dim xExtensionFile As String = Path.GetExtension(.FileName)
 
                     ' The comparison ignores case, so ".TXT" is tab-delimited like ".txt".
                     If xExtensionFile.ToLower = ".txt" Then

@@ -20,7 +20,7 @@ Public Module MainModule
     Public Localize As LocalizeCls
 #End Region
 
-#Region "Public Variables 2"
+#Region "Delimiters and Enums"
     ''' <summary>
     ''' Every field stays Nothing unless the String constructor runs, so MyDelimiter must be
     ''' assigned New Delimiters(...) before use.

@@ -287,7 +287,7 @@ Public Class NewItemFrm
                 TheRow(C.Name) = MyColumns(C.Key, Nothing)
             Next
 
-            TheRow.Item("ItemStatus") = 0
+            TheRow.Item("ItemStatus") = CInt(enumItemStatus.isAdd)
             TheRow.Item("LogText") = String.Empty
             TheRow.Item("LogTime") = DBNull.Value
             ' CShort throws OverflowException if the default format is outside -32768..32767. The

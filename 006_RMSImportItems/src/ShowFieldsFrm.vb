@@ -353,8 +353,6 @@ Public Class ShowFieldsFrm
     End Sub
 
     Private Sub lbVisible_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lbVisible.MouseMove
-        Dim dropEffect As DragDropEffects
-
         If ((e.Button And MouseButtons.Left) = MouseButtons.Left) Then
             ' A drag starts only once the left button is held and the mouse leaves the box
             ' recorded on mouse-down. Rectangle.Empty means no drag is pending.
@@ -362,7 +360,7 @@ Public Class ShowFieldsFrm
                 ' Proceed with the drag and drop, passing in the list item.
                 screenOffset = SystemInformation.WorkingArea.Location
 
-                dropEffect = lbVisible.DoDragDrop(CType(mVisibleFields(indexOfItemUnderMouseToDrag), GridEXColumn), DragDropEffects.Move Or DragDropEffects.Copy)
+                lbVisible.DoDragDrop(CType(mVisibleFields(indexOfItemUnderMouseToDrag), GridEXColumn), DragDropEffects.Move Or DragDropEffects.Copy)
 
 
             End If
@@ -392,14 +390,12 @@ Public Class ShowFieldsFrm
         Dim field As GridEXColumn = Nothing
         If e.Data.GetDataPresent(GetType(GridEXColumn)) Then
             If e.Effect = DragDropEffects.Move Then
-                Dim visibleIndex As Integer = lbVisible.SelectedIndex
-
                 field = CType(e.Data.GetData(GetType(GridEXColumn)), GridEXColumn)
                 ' For a column coming from the available list this Remove finds nothing, so the
                 ' same code handles both reordering and adding.
                 If mVisibleFields Is Nothing Then mVisibleFields = New ArrayList
                 mVisibleFields.Remove(field)
-                If indexOfItemUnderMouseToDrop <> -1 Then
+                If indexOfItemUnderMouseToDrop <> ListBox.NoMatches Then
                     mVisibleFields.Insert(indexOfItemUnderMouseToDrop, field)
                 Else
                     mVisibleFields.Insert(mVisibleFields.Count, field)

@@ -202,7 +202,6 @@ Public Class bcVarsCls
             'Create an array list for storing the PropertyDescriptors 
             Dim arrayList As New ArrayList
             Dim oPropDesc As ComponentModel.PropertyDescriptor
-            Dim sValue As String
             Dim tPropOrdAtt As bcVarsCls.PropertyOrderAttribute
             'For each PropertyDescriptor record its value in the ArrayList 
             For Each oPropDesc In pdc
@@ -211,8 +210,6 @@ Public Class bcVarsCls
                 ' Properties without a PropertyOrderAttribute get order 0. They come before every
                 ' ordered property here and are sorted by name among themselves.
                 If (attr IsNot Nothing) Then
-                    'Set to category of field
-                    sValue = oPropDesc.Category
                     'Add to the ArrayList 
                     tPropOrdAtt = attr
                     arrayList.Add(New bcVarsCls.PropertyOrderPair(oPropDesc.Name, tPropOrdAtt.Order))

@@ -90,7 +90,7 @@ Module ImportItemsTests
         Return GetType(CreateItemsFrm).GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
     End Function
 
-    ''' <summary>CreateItemsFrm_Load (CreateItemsFrm.2.vb) step by step, leaving out the licence check.</summary>
+    ''' <summary>CreateItemsFrm_Load (CreateItemsFrm.Startup.vb) step by step, leaving out the licence check.</summary>
     Private Sub LoadBehindCheck(ByVal f As CreateItemsFrm)
         Dim texts As Resources.ResourceManager = CType(Program.GetType("RMSImportItems.My.Resources.Strings").GetProperty("ResourceManager", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), Resources.ResourceManager)
         MainModule.Localize = New LocalizeCls(CultureInfo.CurrentUICulture, texts)

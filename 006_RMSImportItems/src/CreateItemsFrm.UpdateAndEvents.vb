@@ -212,7 +212,7 @@ Partial Public Class CreateItemsFrm
         SQLSrc = GetSqlSrcForUpdate(ColumnsSelect, ColumnsUpdateSet, ColumnsWhereCriteria)
         Cursor = Cursors.Default
         ' Only bcNiMain rows for this computer with ItemStatus 1 are updated.
-        Ret = ExecUpdateItemPart1(SQLSrc, My.Computer.Name, CByte(1), strStoresIDList)
+        Ret = ExecUpdateItemPart1(SQLSrc, My.Computer.Name, CByte(enumItemStatus.isEdit), strStoresIDList)
 
         If Not Ret Then
             MessageBox.Show(Strings.Msg_ErrorUpdatePart1, PName, MessageBoxButtons.OK, MessageBoxIcon.Error)

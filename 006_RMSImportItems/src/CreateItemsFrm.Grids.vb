@@ -336,7 +336,6 @@ Partial Public Class CreateItemsFrm
     'Validate Items
     Private Sub ValidateItems()
         Dim cmd As New SqlClient.SqlCommand
-        Dim Success As Boolean = True
 
         Try
             Me.Cursor = Cursors.WaitCursor
@@ -360,7 +359,6 @@ Partial Public Class CreateItemsFrm
                 Me.Refresh()
             End With
         Catch ex As Exception
-            Success = False
             HandleError(ex, System.Reflection.MethodBase.GetCurrentMethod().Name)
         Finally
             Me.Cursor = Cursors.Default
@@ -515,7 +513,6 @@ Partial Public Class CreateItemsFrm
     ''' CheckedRowsOnly limits this to ticked rows.
     ''' </summary>
     Private Function GetFieldDataWithComma(ByVal TheGrid As GridEX, ByVal TheGridField As String, ByVal CheckedRowsOnly As Boolean) As String
-        Dim ret As String = String.Empty
         Dim tmpList As New ArrayList
 
         If CheckedRowsOnly = True Then

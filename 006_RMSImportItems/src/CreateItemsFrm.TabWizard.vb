@@ -159,7 +159,7 @@ Partial Public Class CreateItemsFrm
                     .Key = "Header"
                     .Column = GridLog.RootTable.Columns(colStype)
                     .ConditionOperator = ConditionOperator.Equal
-                    .Value1 = 1
+                    .Value1 = CInt(enumSummaryType.Header)
                     With .FormatStyle
                         .FontBold = Janus.Windows.GridEX.TriState.True
                         .ForeColor = Color.Black
@@ -176,7 +176,7 @@ Partial Public Class CreateItemsFrm
                     .Key = "Regular"
                     .Column = GridLog.RootTable.Columns(colStype)
                     .ConditionOperator = ConditionOperator.Equal
-                    .Value1 = 2
+                    .Value1 = CInt(enumSummaryType.Detail)
                     With .FormatStyle
                         .ForeColor = Color.Black
                     End With
@@ -188,7 +188,7 @@ Partial Public Class CreateItemsFrm
                     .Key = "Highlight"
                     .Column = GridLog.RootTable.Columns(colStype)
                     .ConditionOperator = ConditionOperator.Equal
-                    .Value1 = 3
+                    .Value1 = CInt(enumSummaryType.Warning)
                     With .FormatStyle
                         .ForeColor = Color.Red
                     End With
@@ -231,11 +231,11 @@ Partial Public Class CreateItemsFrm
             Dim iItemsToUpdate As Integer
             Dim iItemsToError As Integer
 
-            iItemsToCreate = ValInt(GridItems.GetTotal(GridItems.RootTable.Columns("ItemStatus"), AggregateFunction.Count, New GridEXFilterCondition(GridItems.RootTable.Columns("ItemStatus"), ConditionOperator.Equal, 0)))
-            iItemsToUpdate = ValInt(GridItems.GetTotal(GridItems.RootTable.Columns("ItemStatus"), AggregateFunction.Count, New GridEXFilterCondition(GridItems.RootTable.Columns("ItemStatus"), ConditionOperator.Equal, 1)))
+            iItemsToCreate = ValInt(GridItems.GetTotal(GridItems.RootTable.Columns("ItemStatus"), AggregateFunction.Count, New GridEXFilterCondition(GridItems.RootTable.Columns("ItemStatus"), ConditionOperator.Equal, CInt(enumItemStatus.isAdd))))
+            iItemsToUpdate = ValInt(GridItems.GetTotal(GridItems.RootTable.Columns("ItemStatus"), AggregateFunction.Count, New GridEXFilterCondition(GridItems.RootTable.Columns("ItemStatus"), ConditionOperator.Equal, CInt(enumItemStatus.isEdit))))
             ' ItemStatus 0 means create, 1 means update and 2 means error. For example, 10, 3 and
             ' 2 rows give "2 with errors" in red, then 3 to update and 10 to create.
-            iItemsToError = ValInt(GridItems.GetTotal(GridItems.RootTable.Columns("ItemStatus"), AggregateFunction.Count, New GridEXFilterCondition(GridItems.RootTable.Columns("ItemStatus"), ConditionOperator.Equal, 2)))
+            iItemsToError = ValInt(GridItems.GetTotal(GridItems.RootTable.Columns("ItemStatus"), AggregateFunction.Count, New GridEXFilterCondition(GridItems.RootTable.Columns("ItemStatus"), ConditionOperator.Equal, CInt(enumItemStatus.isError))))
 
             Dim sText As String = String.Empty
 
@@ -438,7 +438,7 @@ Partial Public Class CreateItemsFrm
 
     End Sub
 
-    Private Sub tabNewItems_ChangingSelectedTab(ByVal sender As Object, ByVal e As Janus.Windows.UI.Tab.TabCancelEventArgs) Handles tabWizard.ChangingSelectedTab
+    Private Sub tabWizard_ChangingSelectedTab(ByVal sender As Object, ByVal e As Janus.Windows.UI.Tab.TabCancelEventArgs) Handles tabWizard.ChangingSelectedTab
         ' Only tab changes made by the wizard's own code are allowed. A click on a tab header is
         ' cancelled, so the user can move only through Back and Next, and each step's checks
         ' always run.
