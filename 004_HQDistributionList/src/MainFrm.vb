@@ -285,8 +285,6 @@ Public Class MainFrm
             If Not PostWorksheet(EffectiveDateForm.EffectiveDate) Then
                 MessageBox.Show("The worksheets could not be posted succesfully.", My.Application.Info.Title, _
                     MessageBoxButtons.OK, MessageBoxIcon.Error)
-                EffectiveDateForm.Dispose()
-                Exit Sub
             Else
                 MessageBox.Show("The worksheets were saved succesfully.", My.Application.Info.Title, _
                     MessageBoxButtons.OK, MessageBoxIcon.Information)
